@@ -1,0 +1,57 @@
+Partial Class frmStart
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents cmdEdit2 As System.Windows.Forms.Button
+    Public WithEvents cboR2 As System.Windows.Forms.ComboBox
+    Public WithEvents cmdNew1 As System.Windows.Forms.Button
+    Public WithEvents cmdEdit1 As System.Windows.Forms.Button
+    Public WithEvents cboR1 As System.Windows.Forms.ComboBox
+    Public WithEvents cmdNew0 As System.Windows.Forms.Button
+    Public WithEvents cboR0 As System.Windows.Forms.ComboBox
+    Public WithEvents cmdEdit0 As System.Windows.Forms.Button
+    Public WithEvents _optWeek_8 As System.Windows.Forms.RadioButton
+    Public WithEvents _optWeek_7 As System.Windows.Forms.RadioButton
+    Public WithEvents _optWeek_6 As System.Windows.Forms.RadioButton
+    Public WithEvents _optWeek_5 As System.Windows.Forms.RadioButton
+    Public WithEvents _optWeek_4 As System.Windows.Forms.RadioButton
+    Public WithEvents _optWeek_3 As System.Windows.Forms.RadioButton
+    Public WithEvents _optWeek_2 As System.Windows.Forms.RadioButton
+    Public WithEvents _optWeek_1 As System.Windows.Forms.RadioButton
+    Public WithEvents _optWeek_0 As System.Windows.Forms.RadioButton
+    Public WithEvents DTWeek As System.Windows.Forms.DateTimePicker
+    Public WithEvents _Label1_20 As System.Windows.Forms.Label
+    Public WithEvents Label2 As System.Windows.Forms.Label
+    Public WithEvents Frame4_0 As System.Windows.Forms.GroupBox
+    Public WithEvents cmdZeroD0 As System.Windows.Forms.Button
+    Public WithEvents cmdZeroD1 As System.Windows.Forms.Button
+    Public WithEvents cmdZeroD2 As System.Windows.Forms.Button
+    Public WithEvents cmdZeroD3 As System.Windows.Forms.Button
+    Public WithEvents cmdZeroD4 As System.Windows.Forms.Button
+    Public WithEvents _Picture1_1 As System.Windows.Forms.PictureBox
+    Public WithEvents cboD4 As System.Windows.Forms.ComboBox
+    Public WithEvents _optDay_4 As System.Windows.Forms.RadioButton
+    Public WithEvents cmdND4 As System.Windows.Forms.Button
+    Public WithEvents cmdED4 As System.Windows.Forms.Button
+    Public WithEvents cmdND3 As System.Windows.Forms.Button
+    Public WithEvents cmdED3 As System.Windows.Forms.Button
+    Public WithEvents cboD3 As System.Windows.Forms.ComboBox
+    Public WithEvents cmdND2 As System.Windows.Forms.Button
+    Public WithEvents cmdED2 As System.Windows.Forms.Button
+    Public WithEvents cboD2 As System.Windows.Forms.ComboBox
+    Public WithEvents cmdND1 As System.Windows.Forms.Button
+    Public WithEvents cmdED1 As System.Windows.Forms.Button
+    Public WithEvents cboD1 As System.Windows.Forms.ComboBox
+    Public WithEvents cmdND0 As System.Windows.Forms.Button
+    Public WithEvents cmdED0 As System.Windows.Forms.Button
+    Public WithEvents cboD0 As System.Windows.Forms.ComboBox
+    Public WithEvents _optDay_0 As System.Windows.Forms.RadioButton
+    Public WithEvents _optDay_1 As System.Windows.Forms.RadioButton
+    Public WithEvents _optDay_2 As System.Windows.Forms.RadioButton
+    Public WithEvents _optDay_3 As System.Windows.Forms.RadioButton
+    Public WithEvents DtDay As System.Windows.Forms.DateTimePicker
+    Public WithEvents _Label1_21 As System.Windows.Forms.Label
+    Public WithEvents Label3 As System.Windows.Forms.Label
+    Public WithEvents Frame4_1 As System.Windows.Forms.GroupBox
+    Public WithEvents Frame3 As System.Windows.Forms.GroupBox
+    Public WithEvents _Label1_18 As System.Windows.Forms.Label
+End Class
