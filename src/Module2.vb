@@ -1230,7 +1230,7 @@ errLabel:
 
     '各種初期値読込み
     Public Sub SetInit()
-        Dim cInit As New cInifile
+        Dim cInit As New clsIniFile
         With cInit
             .Path = GetIniPath()
             .Section = "FENRERA"

@@ -142,8 +142,8 @@ Public Class clsDataGridViewPrinter
         Set(value As String)
             ' Accepts only 1-based column numbers separated by commas, such as "1,3". Any
             ' other string is ignored, and the previous setting and list are kept.
-            Dim regex As Text.RegularExpressions.Regex = _
-                New Text.RegularExpressions.Regex("^\d+(,\d+)*$")
+            Dim regex As System.Text.RegularExpressions.Regex = _
+                New System.Text.RegularExpressions.Regex("^\d+(,\d+)*$")
             If regex.Match(value).Success = True Then
                 m_strJointUpperCell = value
                 m_lisJointUpperCell.Clear()

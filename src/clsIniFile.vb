@@ -282,6 +282,24 @@ errWriteValue:
         End Set
     End Property
 
+    Public Property Path() As String
+        Get
+            Path = pstrIniFile
+        End Get
+        Set(ByVal Value As String)
+            pstrIniFile = Value
+        End Set
+    End Property
+
+    Public Property Value() As String
+        Get
+            Value = GetIni()
+        End Get
+        Set(ByVal NewValue As String)
+            WriteValue(NewValue)
+        End Set
+    End Property
+
     Public Property Section() As String
         Get
             Section = pstrSection

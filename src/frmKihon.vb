@@ -73,7 +73,7 @@ Partial Friend Class frmKihon
         '  追加ここまで　2014
 
         '初期化ファイル書き込み（引数：なし）
-        Dim pObjIniFile As cInifile
+        Dim pObjIniFile As clsIniFile
         Dim bRC As Boolean
 
         '企業コードが入力されていない場合
@@ -97,7 +97,7 @@ Partial Friend Class frmKihon
         Module2.gTEL = txtTel.Text
 
 
-        pObjIniFile = New cInifile()
+        pObjIniFile = New clsIniFile()
         ' Each .Value goes with the .Key set just before it, so a new entry needs its Key line
         ' first.
         With pObjIniFile

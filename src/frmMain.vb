@@ -155,7 +155,7 @@ FINISH:
 
 
         ' Both objects are released again in FormClosing.
-        mIni = New cInifile
+        mIni = New clsIniFile
         gErrMsg = New SortObject
         mnuPrint.Enabled = False
         ' Printing and CSV start disabled, and the CSV read handler re-enables mnuCsv when it

@@ -153,7 +153,7 @@ ErrorHandle:
             Exit Function
         End If
 
-        If Right(strFolderPath, 1) = "\" Then
+        If Strings.Right(strFolderPath, 1) = "\" Then
             ' Two-digit year to seconds gives a name like WorkSpace_ followed by 12 digits.
             strFolderPath = strFolderPath & "WorkSpace" & Now.ToString("_yyMMddHHmmss")
         Else

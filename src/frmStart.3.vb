@@ -461,8 +461,8 @@ Exception:
         Dim sTemp As String = ""
         On Error GoTo Exception
 
-        Dim ObjIni As cInifile
-        ObjIni = New cInifile
+        Dim ObjIni As clsIniFile
+        ObjIni = New clsIniFile
         ' This stays ahead of the clsIniFile block, whose path setting is noted to fail for a file
         ' that does not yet exist.
         With ObjIni

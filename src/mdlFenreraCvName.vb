@@ -840,7 +840,7 @@ Module mdlFenreraCvName
     Private Function mStr_GetCSVData(ByRef FileName As String, ByRef RowNumber As Integer, ByRef ColNumber As Integer) As String
         ' Returns "" when neither the given path nor the server folders hold the file, or when the
         ' line or field is missing.
-        Dim IniFile As cInifile
+        Dim IniFile As clsIniFile
         Dim FilePath As String
         Dim inFpoint As Short
         Dim arrData() As String
@@ -851,7 +851,7 @@ Module mdlFenreraCvName
         'サーバに届いているかどうかを常にチェックするため必要
 
         If IsFile(FileName) = 0 Then
-            IniFile = New cInifile
+            IniFile = New clsIniFile
             With IniFile
                 ' The server settings are read from server.ini under the folder GetTempPath
                 ' returns.

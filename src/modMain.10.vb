@@ -9,7 +9,6 @@ Imports MimeKit
 
 Partial Module modMain
 	
-	Public Declare Function GetAsyncKeyState Lib "user32" (ByVal vKey As Integer) As Short
 	
     Public Function ErrCheck(ByVal sFile As String, ByVal sSyubetu As String, ByVal sKinkyu As String, ByRef errFile As String, Optional ByRef bUpdate As Integer = 0, Optional ByRef MotoFile As String = "", _
 	Optional ByRef FileAdd As String = "", Optional ByRef retBit As String = "", Optional ByRef BR As ButtonRet = ButtonRet.BR_NOTEDIT) As Integer

@@ -6,7 +6,6 @@ Partial Module modMain
 
     ' ネットワークサーバーのIPアドレスとフォルダ
     '//エクセルテンプレートから記載要領を取得する際のコマンドライン
-    Public Const VK_CONTROL As Integer = 17
 
     Private Function SetData(ByRef mHead As gHead, ByRef sData() As String) As String
         '****************************************************************************************************

@@ -3,7 +3,6 @@ Partial Module modMain
     'フォーム表示時に設定するコマンドのフラグ
 
     'コントロールキーの定数定義
-    Public Const VK_CONTROL As Integer = &H11
 
     'CSV入力の動作フラグ
 

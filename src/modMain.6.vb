@@ -90,9 +90,9 @@ Partial Module modMain
                     If bNew Then
                         '年月日
                         frmHead.TABMAIN.TabPages.Item(0).Text = Replace(frmHead.TABMAIN.TabPages.Item(0).Text, "######", VB6.Format(NzD(sYmd), "YYYY年MM月DD日"), 1)
-                        frmHead.TABMAIN.TabPages.Item(1).Text = Replace(frmHead.TABMAIN.TabPages.Item(1).Text, "######", VB6.Format(DateAdd(DateInterval.Day, -7, NzD(sYmd)), "YYYY年MM月DD日"), 1)
-                        frmHead.TABMAIN.TabPages.Item(2).Text = Replace(frmHead.TABMAIN.TabPages.Item(2).Text, "######", VB6.Format(DateAdd(DateInterval.Day, -1, VB6.Format(NzD(sYmd), "YYYY/MM/01")), "YYYY年MM月DD日"), 1)
-                        frmHead.TABMAIN.TabPages.Item(3).Text = Replace(frmHead.TABMAIN.TabPages.Item(3).Text, "######", VB6.Format(DateAdd(DateInterval.Day, -1, VB6.Format(DateAdd(DateInterval.Month, -1, NzD(sYmd)), "YYYY/MM/01")), "YYYY年MM月DD日"), 1)
+                        frmHead.TABMAIN.TabPages.Item(1).Text = Replace(frmHead.TABMAIN.TabPages.Item(1).Text, "######", VB6.Format(DateAdd(DateInterval.Day, -7, CDate(NzD(sYmd))), "YYYY年MM月DD日"), 1)
+                        frmHead.TABMAIN.TabPages.Item(2).Text = Replace(frmHead.TABMAIN.TabPages.Item(2).Text, "######", VB6.Format(DateAdd(DateInterval.Day, -1, CDate(VB6.Format(NzD(sYmd), "YYYY/MM/01"))), "YYYY年MM月DD日"), 1)
+                        frmHead.TABMAIN.TabPages.Item(3).Text = Replace(frmHead.TABMAIN.TabPages.Item(3).Text, "######", VB6.Format(DateAdd(DateInterval.Day, -1, CDate(VB6.Format(DateAdd(DateInterval.Month, -1, CDate(NzD(sYmd))), "YYYY/MM/01"))), "YYYY年MM月DD日"), 1)
                     Else
                         ' For an opened file the tab texts are filled after reading.
                         frmHead.TABMAIN.TabPages.Item(0).Tag = Nothing
@@ -185,27 +185,27 @@ ExitRead:
             End If
         End If
         If LenTrim(frmHead.GRDYUSOJO2.Tag) <= 0 Then
-            frmHead.TABMAIN.TabPages.Item(1).Text = Replace(frmHead.TABMAIN.TabPages.Item(1).Text, "######", VB6.Format(DateAdd(DateInterval.Day, -7, NzD(sYmd)), "YYYY年MM月DD日"), 1)
-            frmHead.GRDYUSOJO2.Tag = "352," & VB6.Format(DateAdd(DateInterval.Day, -7, NzD(sYmd)), "YYYY") & "," & VB6.Format(DateAdd(DateInterval.Day, -7, NzD(sYmd)), "MM") & "," & VB6.Format(DateAdd(DateInterval.Day, -7, NzD(sYmd)), "DD")
+            frmHead.TABMAIN.TabPages.Item(1).Text = Replace(frmHead.TABMAIN.TabPages.Item(1).Text, "######", VB6.Format(DateAdd(DateInterval.Day, -7, CDate(NzD(sYmd))), "YYYY年MM月DD日"), 1)
+            frmHead.GRDYUSOJO2.Tag = "352," & VB6.Format(DateAdd(DateInterval.Day, -7, CDate(NzD(sYmd))), "YYYY") & "," & VB6.Format(DateAdd(DateInterval.Day, -7, CDate(NzD(sYmd))), "MM") & "," & VB6.Format(DateAdd(DateInterval.Day, -7, CDate(NzD(sYmd))), "DD")
         Else
             If Not bNew Then
-                frmHead.TABMAIN.TabPages.Item(1).Text = Replace(frmHead.TABMAIN.TabPages.Item(1).Text, "######", VB6.Format(DateAdd(DateInterval.Day, -7, NzD(sYmd)), "YYYY年MM月DD日"), 1)
+                frmHead.TABMAIN.TabPages.Item(1).Text = Replace(frmHead.TABMAIN.TabPages.Item(1).Text, "######", VB6.Format(DateAdd(DateInterval.Day, -7, CDate(NzD(sYmd))), "YYYY年MM月DD日"), 1)
             End If
         End If
         If LenTrim(frmHead.GRDYUSOJO3.Tag) <= 0 Then
-            frmHead.TABMAIN.TabPages.Item(2).Text = Replace(frmHead.TABMAIN.TabPages.Item(2).Text, "######", VB6.Format(DateAdd(DateInterval.Day, -1, VB6.Format(NzD(sYmd), "YYYY/MM/01")), "YYYY年MM月DD日"), 1)
-            frmHead.GRDYUSOJO3.Tag = "353," & VB6.Format(DateAdd(DateInterval.Day, -1, VB6.Format(NzD(sYmd), "YYYY/MM/01")), "YYYY") & "," & VB6.Format(DateAdd(DateInterval.Day, -1, VB6.Format(NzD(sYmd), "YYYY/MM/01")), "MM") & "," & VB6.Format(DateAdd(DateInterval.Day, -1, VB6.Format(NzD(sYmd), "YYYY/MM/01")), "DD")
+            frmHead.TABMAIN.TabPages.Item(2).Text = Replace(frmHead.TABMAIN.TabPages.Item(2).Text, "######", VB6.Format(DateAdd(DateInterval.Day, -1, CDate(VB6.Format(NzD(sYmd), "YYYY/MM/01"))), "YYYY年MM月DD日"), 1)
+            frmHead.GRDYUSOJO3.Tag = "353," & VB6.Format(DateAdd(DateInterval.Day, -1, CDate(VB6.Format(NzD(sYmd), "YYYY/MM/01"))), "YYYY") & "," & VB6.Format(DateAdd(DateInterval.Day, -1, CDate(VB6.Format(NzD(sYmd), "YYYY/MM/01"))), "MM") & "," & VB6.Format(DateAdd(DateInterval.Day, -1, CDate(VB6.Format(NzD(sYmd), "YYYY/MM/01"))), "DD")
         Else
             If Not bNew Then
-                frmHead.TABMAIN.TabPages.Item(2).Text = Replace(frmHead.TABMAIN.TabPages.Item(2).Text, "######", VB6.Format(DateAdd(DateInterval.Day, -1, VB6.Format(NzD(sYmd), "YYYY/MM/01")), "YYYY年MM月DD日"), 1)
+                frmHead.TABMAIN.TabPages.Item(2).Text = Replace(frmHead.TABMAIN.TabPages.Item(2).Text, "######", VB6.Format(DateAdd(DateInterval.Day, -1, CDate(VB6.Format(NzD(sYmd), "YYYY/MM/01"))), "YYYY年MM月DD日"), 1)
             End If
         End If
         If LenTrim(frmHead.GRDYUSOJO4.Tag) <= 0 Then
-            frmHead.TABMAIN.TabPages.Item(3).Text = Replace(frmHead.TABMAIN.TabPages.Item(3).Text, "######", VB6.Format(DateAdd(DateInterval.Day, -1, VB6.Format(DateAdd(DateInterval.Month, -1, NzD(sYmd)), "YYYY/MM/01")), "YYYY年MM月DD日"), 1)
-            frmHead.GRDYUSOJO4.Tag = "354," & VB6.Format(DateAdd(DateInterval.Day, -1, VB6.Format(DateAdd(DateInterval.Month, -1, NzD(sYmd)), "YYYY/MM/01")), "YYYY") & "," & VB6.Format(DateAdd(DateInterval.Day, -1, VB6.Format(DateAdd(DateInterval.Month, -1, NzD(sYmd)), "YYYY/MM/01")), "MM") & "," & VB6.Format(DateAdd(DateInterval.Day, -1, VB6.Format(DateAdd(DateInterval.Month, -1, NzD(sYmd)), "YYYY/MM/01")), "DD")
+            frmHead.TABMAIN.TabPages.Item(3).Text = Replace(frmHead.TABMAIN.TabPages.Item(3).Text, "######", VB6.Format(DateAdd(DateInterval.Day, -1, CDate(VB6.Format(DateAdd(DateInterval.Month, -1, CDate(NzD(sYmd))), "YYYY/MM/01"))), "YYYY年MM月DD日"), 1)
+            frmHead.GRDYUSOJO4.Tag = "354," & VB6.Format(DateAdd(DateInterval.Day, -1, CDate(VB6.Format(DateAdd(DateInterval.Month, -1, CDate(NzD(sYmd))), "YYYY/MM/01"))), "YYYY") & "," & VB6.Format(DateAdd(DateInterval.Day, -1, CDate(VB6.Format(DateAdd(DateInterval.Month, -1, CDate(NzD(sYmd))), "YYYY/MM/01"))), "MM") & "," & VB6.Format(DateAdd(DateInterval.Day, -1, CDate(VB6.Format(DateAdd(DateInterval.Month, -1, CDate(NzD(sYmd))), "YYYY/MM/01"))), "DD")
         Else
             If Not bNew Then
-                frmHead.TABMAIN.TabPages.Item(3).Text = Replace(frmHead.TABMAIN.TabPages.Item(3).Text, "######", VB6.Format(DateAdd(DateInterval.Day, -1, VB6.Format(DateAdd(DateInterval.Month, -1, NzD(sYmd)), "YYYY/MM/01")), "YYYY年MM月DD日"), 1)
+                frmHead.TABMAIN.TabPages.Item(3).Text = Replace(frmHead.TABMAIN.TabPages.Item(3).Text, "######", VB6.Format(DateAdd(DateInterval.Day, -1, CDate(VB6.Format(DateAdd(DateInterval.Month, -1, CDate(NzD(sYmd))), "YYYY/MM/01"))), "YYYY年MM月DD日"), 1)
             End If
         End If
         pHead.sSyubetsu = frmHead.mType

@@ -341,10 +341,7 @@ L0:
 	
 	Public gHeadEdit As Boolean
 	
-	Public mIni As cInifile
-	Public Structure ButtonRet
-		Dim Button As String
-	End Structure
+	Public mIni As clsIniFile
 	
 	
 	Public gErrMsg As SortObject
