@@ -240,4 +240,124 @@ ExitRead:
 ExitPath:
     End Function
 
+    ''' <summary>
+    ''' Shows frmZaikoJisseki and fills it from a report of type 36: the header, then records 361
+    ''' (前週末) and 362 (前々週末). Returns False when a record type is unknown.
+    ''' </summary>
+    Function FOpen36(ByRef pHead As gHead, ByRef sYmd As String, Optional ByRef bNew As Boolean = False, Optional ByRef bDirect As Boolean = False) As Boolean
+        Dim frmHead As frmZaikoJisseki
+        Dim fp As Integer
+        Dim md As String
+        Dim s() As String
+        Dim lins() As String
+        Dim grid As DataGridView
+        Dim a() As String
+        Dim i As Integer
+        Dim j As Integer
+        Dim l As Integer
+        Dim f As String
+        Dim c As Integer
+
+        frmHead = New frmZaikoJisseki
+        frmHead.Show()
+        If bNew Then
+            f = GetTempPath() & "\tmp" & pHead.sSyubetsu & ".txt"
+        ElseIf bDirect Then
+            f = pHead.sBFile
+            pHead.sBFile = Mid(pHead.sBFile, InStrRev(pHead.sBFile, "\") + 1)
+        Else
+            f = pHead.sFolda & "\" & pHead.sBFile
+        End If
+        i361 = -1
+        fp = FreeFile()
+        FileOpen(fp, f, OpenMode.Input)
+        While Not EOF(fp)
+            lins = Split(CutSpace(LineInput(fp)), vbLf)
+            For j = 0 To UBound(lins)
+                If Len(lins(j)) <= 0 Then
+                    Exit For
+                End If
+                a = Split(lins(j), ",")
+                If c <= 0 Then
+                    s = a
+                    SetHeadGrid(frmHead.GRDHEAD, a, pHead, frmHead)
+                    frmHead.mSyubetsu = "0" '申請種別ＮＯ
+                    If a(0) = "32" Then
+                        frmHead.mSyubetsu = "1" '更新種別ＮＯ
+                    End If
+                    If Len(frmHead.mType) <= 0 Then
+                        frmHead.mType = "36" & VB.Right(a(0), 1)
+                    End If
+                Else
+                    Select Case a(0)
+                        Case "361", "362"
+                            grid = IIf(a(0) = "361", frmHead.GRDSEIYUJO1, frmHead.GRDSEIYUJO2)
+                            If UBound(a) < grid.Columns.Count - 1 Then
+                                ReDim Preserve a(grid.Columns.Count - 1)
+                            End If
+                            l = grid.Rows.Count - 1
+                            grid.Rows.Add()
+                            ' Field 4 is the office code, with its name in column 0; field n goes to column n-3.
+                            For i = 4 To UBound(a)
+                                If i - 3 < grid.Columns.Count Then
+                                    grid.Item(i - 3, l).Value = a(i)
+                                End If
+                            Next i
+                            grid.Item(0, l).Value = GetName(a(4), Kbn.e_kigyojigyosho, True)
+                            i361 = i361 + 1
+                            If i361 > 299 Then
+                                MsgBox("データが300件を超えています", MsgBoxStyle.Critical)
+                                GoTo ExitRead
+                            End If
+                            g361(i361, 0) = a(1) & a(2) & a(3)
+                            g361(i361, 1) = a(4)
+                            grid.Tag = JoinHead(a, 3)
+                        Case Else
+                            FileClose(fp)
+                            frmHead.Close()
+                            MsgBox("読み込んだデータの種別が不正です", MsgBoxStyle.Critical)
+                            GoTo ExitPath
+                    End Select
+                End If
+                c = c + 1
+            Next
+        End While
+ExitRead:
+        FileClose(fp)
+
+        ' A tab absent from the file gets its Tag from the report date (前週末) or the week before (前々週末).
+        If LenTrim(frmHead.GRDSEIYUJO1.Tag) <= 0 Then
+            frmHead.GRDSEIYUJO1.Tag = "361," & VB6.Format(NzD(sYmd), "YYYY,MM,DD")
+        End If
+        If LenTrim(frmHead.GRDSEIYUJO2.Tag) <= 0 Then
+            frmHead.GRDSEIYUJO2.Tag = "362," & VB6.Format(DateAdd(DateInterval.Day, -7, CDate(NzD(sYmd))), "YYYY,MM,DD")
+        End If
+        frmHead.TABMAIN.TabPages.Item(0).Text = Replace(frmHead.TABMAIN.TabPages.Item(0).Text, "######", VB6.Format(Split(frmHead.GRDSEIYUJO1.Tag, ",", 2)(1).Replace(",", "/"), "YYYY年MM月DD日"), 1)
+        frmHead.TABMAIN.TabPages.Item(1).Text = Replace(frmHead.TABMAIN.TabPages.Item(1).Text, "######", VB6.Format(Split(frmHead.GRDSEIYUJO2.Tag, ",", 2)(1).Replace(",", "/"), "YYYY年MM月DD日"), 1)
+        pHead.sSyubetsu = frmHead.mType
+
+        GrdAlignment(frmHead.mType, frmHead.GRDSEIYUJO1)
+        GrdAlignment(frmHead.mType, frmHead.GRDSEIYUJO2)
+
+        Call SetHead(frmHead.GRDHEAD, md, sYmd, s, pHead, 11)
+
+        FOpen36 = True
+
+        If frmHead.mSyubetsu = "0" Then
+            frmHead._PicSyu_0.Visible = True
+        End If
+
+        If gCommand Then
+            frmHead.CheckItem()
+            gCommand = False
+        End If
+
+        If gCSV Then
+            frmHead.mblnEdit = True
+        End If
+        MoveFrm(frmHead)
+        frmHead.drowSum()
+ExitPath:
+    End Function
+
 End Module

@@ -1,0 +1,31 @@
+Option Strict Off
+Option Explicit On
+Friend Class frmKankyo
+	Inherits System.Windows.Forms.Form
+
+	Private Sub frmKankyo_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+		txtDataPath.Text = gDataPath
+		txtMasterPath.Text = gMasterPath
+		If IsNumeric(gHoji) Then numHoji.Value = CDec(gHoji)
+	End Sub
+
+	Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
+		'------------------------------------------------------------------------
+		'　処理概要　：ファイル格納フォルダ及びデータ保持期間をFENRERA.iniに書き込み、再読込する
+		'------------------------------------------------------------------------
+		Dim cIni As New clsIniFile
+		With cIni
+			.Path = GetIniPath()
+			.Section = "FENRERA"
+			.Key = "DataPath" : .Value = Trim(txtDataPath.Text)
+			.Key = "MasterPath" : .Value = Trim(txtMasterPath.Text)
+			.Key = "Hoji" : .Value = CStr(numHoji.Value)
+		End With
+		Call SetInit()
+		Me.Close()
+	End Sub
+
+	Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
+		Me.Close()
+	End Sub
+End Class
