@@ -10,6 +10,9 @@ Partial Friend Class frmStart
 	''' pick up settings and files changed on other screens.
 	''' </summary>
 	Private Sub frmStart_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
+		' Mono raises an MDI child's first Activated while its window is made, before Load has read
+		' the settings; Load raises it again at its end.
+		If Not Created Then Exit Sub
 		WindowState = System.Windows.Forms.FormWindowState.Maximized
 
 		lblData.Text = gDataPath
@@ -197,6 +200,7 @@ Partial Friend Class frmStart
         WindowState = System.Windows.Forms.FormWindowState.Maximized
         MaximizeBox = False
         MinimizeBox = False
+        OnActivated(System.EventArgs.Empty)
 	End Sub
 	
 	Private Sub InsertMDB(ByRef Tbl As String, ByRef strFileName As String)

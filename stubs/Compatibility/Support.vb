@@ -138,9 +138,10 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
         Private ReadOnly m_Length As Integer
         Private m_Value As String
 
+        ''' <summary>Starts as MaxChars null characters, as a VB6 String * n does.</summary>
         Public Sub New(ByVal MaxChars As Integer)
             m_Length = MaxChars
-            Value = Nothing
+            m_Value = New String(ChrW(0), MaxChars)
         End Sub
 
         Public Property Value() As String

@@ -1,0 +1,16 @@
+Imports prjEdit.My
+
+Public Class StartTest
+    <Fact> Public Sub StartScreenShowsSettingsAndFillsDateCombosFromDataFolder()
+        Reset()
+        WriteReport("KI20261212" & Kigyo & "-w07.csv", "31,2026,12,12," & Kigyo & ",山田,需給部,03-0000-0000,2026,12,14,36A")
+        StartProgram()
+        Ui(Sub()
+               Dim s = MyProject.Forms.frmStart
+               Assert.True(s.Visible)
+               Assert.Equal(DataDir, s.lblData.Text)
+               Assert.Equal("テスト石油", s.lblKigyoName.Text)
+               Assert.Contains("2026/12/12", s.cboR8.Items.Cast(Of Object).Select(Function(o) o.ToString()))
+           End Sub)
+    End Sub
+End Class
