@@ -506,7 +506,7 @@ FINISH:
                     GoTo PASS
                 End If
         End Select
-        System.IO.File.Delete(GetTempPath & "\tmp" & ActiveMdiChild.Text & ".txt")
+        System.IO.File.Delete(GetTempPath & "\tmp" & mHead.sSyubetsu & ".txt")
         MsgBox(strFileName & "からデータを読み込みました", vbInformation)
         mnuCsv.Enabled = True
         gCSV = False
@@ -515,8 +515,8 @@ FINISH:
 ' Any FOpen that returns False lands here. The temp file is removed if present and the read is
 ' reported as failed.
 PASS:
-        If IsFile(GetTempPath & "\tmp" & ActiveMdiChild.Text & ".txt") <> 0 Then
-            System.IO.File.Delete(GetTempPath & "\tmp" & ActiveMdiChild.Text & ".txt")
+        If IsFile(GetTempPath & "\tmp" & mHead.sSyubetsu & ".txt") <> 0 Then
+            System.IO.File.Delete(GetTempPath & "\tmp" & mHead.sSyubetsu & ".txt")
         End If
 
         MsgBox("CSVファイルの読み込みに失敗しました", vbCritical)

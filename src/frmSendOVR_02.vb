@@ -108,7 +108,7 @@ ErrorHandle:
         udtEncrypt = New clsCryptFile
         ' InFile and OutFile carry the password text itself here, not file paths.
         udtEncrypt.InFile = strPass
-        udtEncrypt.Password = "YOUR_CRYPT_PASSWORD"
+        udtEncrypt.Password = "CRYPT_PASSWORD_PLACEHOLDER"
         If udtEncrypt.Decrypt(1) <> True Then
             ErrMsg = udtEncrypt.GetErrMsg
             udtEncrypt = Nothing
@@ -212,7 +212,7 @@ ErrorHandle:
         udtEncrypt.InFile = strSourFile
         ' p_strTemupFile is set by FncFixFileName, which must run before this.
         udtEncrypt.OutFile = strOutFile
-        udtEncrypt.Password = "YOUR_CRYPT_PASSWORD"
+        udtEncrypt.Password = "CRYPT_PASSWORD_PLACEHOLDER"
         If udtEncrypt.Encrypt(0) <> True Then
             ErrMsg = udtEncrypt.GetErrMsg
             udtEncrypt = Nothing

@@ -500,11 +500,11 @@ Partial Friend Class frmTsumiden
                             With GRDTSUMIDEN1
                                 If Temp(8) = "0" Then
                                     'エラー
-                                    .Item(f31(FenreraCnvNam.H_Code - 1), FenreraCnvNam.V_Code).Style.BackColor = ERRBKCOLOR
+                                    .Item(CInt(f31(FenreraCnvNam.H_Code - 1)), FenreraCnvNam.V_Code).Style.BackColor = ERRBKCOLOR
                                     intLck = True
                                 Else
-                                    If .Item(f31(FenreraCnvNam.H_Code - 1), FenreraCnvNam.V_Code).Style.BackColor <> ERRBKCOLOR Then
-                                        .Item(f31(FenreraCnvNam.H_Code - 1), FenreraCnvNam.V_Code).Style.BackColor = WNGBKCOLOR
+                                    If .Item(CInt(f31(FenreraCnvNam.H_Code - 1)), FenreraCnvNam.V_Code).Style.BackColor <> ERRBKCOLOR Then
+                                        .Item(CInt(f31(FenreraCnvNam.H_Code - 1)), FenreraCnvNam.V_Code).Style.BackColor = WNGBKCOLOR
                                     End If
                                 End If
                             End With

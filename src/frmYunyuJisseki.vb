@@ -994,7 +994,7 @@ GoodbyeErr:
         Dim tmpShift As Boolean = e.Shift
         Call KeyDown_Renamed(tmpKeyCode, tmpShift, CType(sender, System.Windows.Forms.DataGridView))
     End Sub
-    Private Sub GRDTSUMIDEN1_CellLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDYUNYU1.CellLeave
+    Private Sub GRDTSUMIDEN1_CellLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDYUNYU1.CellLeave, GRDYUNYU2.CellLeave, GRDYUNYU3.CellLeave
         Try
             'マウスでクリックしただけの時は、セルの値に変更はないので、
             '検証しないようにする
@@ -1006,7 +1006,7 @@ GoodbyeErr:
 
     End Sub
 
-    Private Sub GRDTSUMIDEN1_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDYUNYU1.CellValueChanged
+    Private Sub GRDTSUMIDEN1_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDYUNYU1.CellValueChanged, GRDYUNYU2.CellValueChanged, GRDYUNYU3.CellValueChanged
         '変更を行った場合のみ
         If fromRow = 0 AndAlso fromCol = 0 Then Exit Sub
         mblnEdit = True

@@ -474,7 +474,7 @@ Friend Class frmZaikoJisseki
                         CmdStrg = GetCode(Kbn.e_kigyojigyosho, GRD.Item(intRow, intCol).Value, gKigyoCD)
                 End Select
                 If CmdStrg <> Nothing Then
-                    ' When Chofuku finds the value in column 0 of another row, nothing changes.
+                    ' When Chofuku finds the value in column 1 of another row, nothing changes.
                     If Chofuku(CmdStrg, intCol, GRD) Then Exit Sub
                     ' Right-click picks add a new row only while the grid has fewer than 80 rows.
                     If GRD.Rows.Count < 80 Then
@@ -728,7 +728,7 @@ Friend Class frmZaikoJisseki
                         If TabID = 1 Then
                             strName = strName & varData2.V_Name & ","
                         Else
-                            strName = strName & CsvLine(6) - (Target.Rows.Count - 1) + 1 & "行目,"
+                            strName = strName & CsvLine(6) - (GRDSEIYUJO1.Rows.Count - 1) + 1 & "行目,"
                         End If
                         strName = strName & varData2.H_Name & ","
                         strName = strName & CsvLine(9) & ","
@@ -1026,7 +1026,7 @@ ERR_Renamed:
         With GRD
             For C = 0 To .Rows.Count - 1
                 If C = r Then GoTo NEXT_C
-                If s = GRD.Item(0, C).Value Then GoTo FOUND
+                If s = GRD.Item(1, C).Value Then GoTo FOUND
 NEXT_C:
             Next
         End With

@@ -140,16 +140,16 @@ Partial Module modMain
                                     ' its three date fields joined together.
                                     Case Is = 2
                                         i351 = i351 + 1
-                                        ' Stops reading once the index passes 300. Rows already
+                                        ' Stops reading once the index passes 299. Rows already
                                         ' added stay, and the form is still shown with True
                                         ' returned.
-                                        If i351 > 300 Then
+                                        If i351 > 299 Then
                                             MsgBox("データが300件を超えています", MsgBoxStyle.Critical)
                                             GoTo ExitRead
                                         End If
                                         g351(i351, 0) = a(1) & a(2) & a(3)
                                     Case Is = 4
-                                        If i351 > 300 Then
+                                        If i351 > 299 Then
                                             MsgBox("データが300件を超えています", MsgBoxStyle.Critical)
                                             GoTo ExitRead
                                         End If

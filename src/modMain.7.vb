@@ -264,8 +264,8 @@ Partial Module modMain
 
         If Not WriteCSV(sArr(2), sCsv) Then
             Call SetMsgBox("データベースの更新に失敗しました", MsgBoxStyle.Critical)
+            Return False
         End If
-        ' True is returned even when the copy failed. That failure is only reported by a message.
         Return True
 
     End Function

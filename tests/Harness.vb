@@ -13,7 +13,7 @@ Friend Module Harness
     Public ReadOnly DataDir As String = Path.Combine(Root, "data")
     Public ReadOnly ConfigDir As String = Path.Combine(Root, "config")
     Public ReadOnly MasterDir As String = AppDomain.CurrentDomain.BaseDirectory
-    Public Const Kigyo As String = "0101"
+    Public Const Kigyo As String = "101"
     Public ReadOnly Messages As New List(Of String)
     Public ReadOnly Answers As New Queue(Of MsgBoxResult)
     Public ProgramError As Exception
