@@ -1291,6 +1291,7 @@ Partial Class frmStart
         '
         'DTWeek
         '
+        Me.DTWeek.CustomFormat = "yyyy/MM/dd"
         Me.DTWeek.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.DTWeek.Location = New System.Drawing.Point(212, 20)
         Me.DTWeek.Name = "DTWeek"
@@ -1722,6 +1723,7 @@ Partial Class frmStart
         '
         'DtDay
         '
+        Me.DtDay.CustomFormat = "yyyy/MM/dd"
         Me.DtDay.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.DtDay.Location = New System.Drawing.Point(212, 20)
         Me.DtDay.Name = "DtDay"
