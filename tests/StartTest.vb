@@ -11,6 +11,20 @@ Public Class StartTest
                Assert.Equal(DataDir, s.lblData.Text)
                Assert.Equal("テスト石油", s.lblKigyoName.Text)
                Assert.Contains("2026/12/12", s.cboR8.Items.Cast(Of Object).Select(Function(o) o.ToString()))
+               Assert.Equal("千葉製油所", GetName("101001", Module2.Kbn.e_kigyojigyosho, True))
+           End Sub)
+    End Sub
+
+    <Fact> Public Sub FirstStartWritesTheSettingsFileAndLeavesSendingOff()
+        Reset()
+        File.Delete(GetIniPath())
+        StartProgram()
+        Dim ini = File.ReadAllText(GetIniPath())
+        Assert.Contains("[USER]", ini)
+        Assert.Contains("HOUKOKU=石油動態報告", ini)
+        Ui(Sub()
+               Assert.False(MyProject.Forms.frmStart.cmdMail.Enabled)
+               Assert.False(MyProject.Forms.frmStart.cmdExp.Enabled)
            End Sub)
     End Sub
 End Class
