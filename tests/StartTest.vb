@@ -27,4 +27,24 @@ Public Class StartTest
                Assert.False(MyProject.Forms.frmStart.cmdExp.Enabled)
            End Sub)
     End Sub
+
+    <Fact> Public Sub DailySwitchAndWeeklyDateKeptToSaturdays()
+        Reset()
+        StartProgram()
+        Ui(Sub()
+               Dim s = MyProject.Forms.frmStart
+               s.Option2.PerformClick()
+               Assert.True(s.Frame4_1.Enabled)
+               Assert.False(s.Frame4_0.Enabled)
+               s.Option1.PerformClick()
+               Assert.True(s.DTWeek.Enabled)
+               Dim saturday = s.DTWeek.Value
+               Assert.Equal(DayOfWeek.Saturday, saturday.DayOfWeek)
+               ' A picked Friday goes back to the Saturday, with the message.
+               s.DTWeek.Value = saturday.AddDays(-1)
+               GetType(DateTimePicker).GetMethod("OnCloseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(s.DTWeek, {EventArgs.Empty})
+               Assert.Equal(saturday, s.DTWeek.Value)
+           End Sub)
+        Assert.Equal({"週次は土曜日以外選択できません"}, Messages)
+    End Sub
 End Class
