@@ -21,6 +21,8 @@ if ! lpstat -p PDF >/dev/null 2>&1; then
     lpadmin -p PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null
 fi
 lpoptions -d PDF >/dev/null
+# aiosmtpd makes the Maildir subfolders only when it creates the folder itself.
+mkdir -p "${SMTP_MAILDIR:-/tmp/prjedit-mail}"/{cur,new,tmp}
 if ! (exec 3<>/dev/tcp/127.0.0.1/2525) 2>/dev/null; then
     nohup /usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:2525 -c aiosmtpd.handlers.Mailbox "${SMTP_MAILDIR:-/tmp/prjedit-mail}" >/dev/null 2>&1 &
     sleep 1

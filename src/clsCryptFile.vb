@@ -297,7 +297,9 @@ Friend Class clsCryptFile
 
         'CSP(Cryptographic Service Provider)からRSAとAESのキーコンテナのハンドルを取得
         'コンテナが既に存在する場合はlngResultは0以外の値になる
-        Dim Container As String = vbNullString
+        ' "" asks for the default container as vbNullString does; Mono throws after a Declare
+        ' call that is given Nothing for a ByVal String.
+        Dim Container As String = ""
         Dim Provider As String = MS_DEF_PROV
         If (CryptAcquireContext(hProv, Container, Provider, PROV_RSA_FULL, 0) = 0) Then
             'First try to create keyset

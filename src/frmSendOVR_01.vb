@@ -847,7 +847,8 @@ LocalErr:
             Exit Sub
         End If
 
-        strPathName = OpenFileDialog1.FileName
+        ' The dialog gives "/" under Mono; names below are cut at the last "\".
+        strPathName = Replace(OpenFileDialog1.FileName, "/", "\")
 
         'ファイル名生成
         intCnt_02 = InStrRev(strPathName, "\")

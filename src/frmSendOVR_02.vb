@@ -422,7 +422,8 @@ ErrorHandle:
         If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.Cancel Then Exit Sub
 
         'ﾌｧｲﾙを取得
-        strFileName = OpenFileDialog1.FileName
+        ' The dialog gives "/" under Mono; names below are cut at the last "\".
+        strFileName = Replace(OpenFileDialog1.FileName, "/", "\")
 
         If (GetAttr(OpenFileDialog1.FileName) And FileAttribute.Directory) = FileAttribute.Directory Then
             Exit Sub

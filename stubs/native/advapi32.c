@@ -6,6 +6,8 @@
  * program names) and 128 with the others, or the length in the flags' upper 16 bits;
  * a 40-bit key gets 11 zero bytes of salt (unless CRYPT_NO_SALT), so RC4 runs on a
  * 16-byte key. RC4 keeps its state across CryptEncrypt calls until Final is TRUE.
+ * There is one key container: its name is not looked at, so NULL and "" (which
+ * clsCryptFile passes, as Mono cannot pass Nothing) both mean the default one.
  *
  * Handles are small numbers, because the program keeps some of them in 32-bit
  * Integers. MD5 (RFC 1321) and RC4 are written out below. */
