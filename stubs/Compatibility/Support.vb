@@ -235,7 +235,8 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
         End Sub
     End Class
 
-    <ProvideProperty("Index", GetType(Label))> Public Class LabelArray
+    ''' <summary>A control array of one control type, extending each such control with Index.</summary>
+    Public MustInherit Class ControlArrayOf(Of T As Control)
         Inherits BaseControlArray
         Implements IExtenderProvider
 
@@ -250,13 +251,13 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
             Return BaseCanExtend(Target)
         End Function
 
-        Public Sub SetIndex(ByVal o As Label, ByVal Index As Short)
+        Public Sub SetIndex(ByVal o As T, ByVal Index As Short)
             BaseSetIndex(o, Index)
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal Index As Short) As Label
+        Default Public ReadOnly Property Item(ByVal Index As Short) As T
             Get
-                Return CType(BaseGetItem(Index), Label)
+                Return CType(BaseGetItem(Index), T)
             End Get
         End Property
 
@@ -264,41 +265,24 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
         End Sub
 
         Protected Overrides Function GetControlInstanceType() As Type
-            Return GetType(Label)
+            Return GetType(T)
         End Function
     End Class
 
-    <ProvideProperty("Index", GetType(GroupBox))> Public Class GroupBoxArray
-        Inherits BaseControlArray
-        Implements IExtenderProvider
-
-        Public Sub New()
-        End Sub
+    <ProvideProperty("Index", GetType(Label))> Public Class LabelArray
+        Inherits ControlArrayOf(Of Label)
 
         Public Sub New(ByVal Container As IContainer)
             MyBase.New(Container)
         End Sub
+    End Class
 
-        Public Function CanExtend(ByVal Target As Object) As Boolean Implements IExtenderProvider.CanExtend
-            Return BaseCanExtend(Target)
-        End Function
+    <ProvideProperty("Index", GetType(GroupBox))> Public Class GroupBoxArray
+        Inherits ControlArrayOf(Of GroupBox)
 
-        Public Sub SetIndex(ByVal o As GroupBox, ByVal Index As Short)
-            BaseSetIndex(o, Index)
+        Public Sub New(ByVal Container As IContainer)
+            MyBase.New(Container)
         End Sub
-
-        Default Public ReadOnly Property Item(ByVal Index As Short) As GroupBox
-            Get
-                Return CType(BaseGetItem(Index), GroupBox)
-            End Get
-        End Property
-
-        Protected Overrides Sub HookUpControlEvents(ByVal o As Object)
-        End Sub
-
-        Protected Overrides Function GetControlInstanceType() As Type
-            Return GetType(GroupBox)
-        End Function
     End Class
 
     ''' <summary>VB6 FileListBox: lists the names of the files in Path that match Pattern (several split by ";").</summary>
