@@ -1122,11 +1122,6 @@ INTEGRITY_CHK:
         Dim KEY As String
         Dim i As Integer
 
-        Select Case GRDSYORI1.CurrentCell.ColumnIndex
-            Case 0, 2
-
-        End Select
-
         Select Case Shift
 
             Case 2
@@ -1199,7 +1194,7 @@ INTEGRITY_CHK:
         End With
     End Sub
 
-    Private Sub GRDSYORI1_CellValidated(sender As Object, e As DataGridViewCellEventArgs) Handles GRDSYORI1.CellValidated
+    Private Sub GRDSYORI1_CellValidated(sender As Object, e As DataGridViewCellEventArgs) Handles GRDSYORI1.CellEndEdit
         Dim ths As DataGridView = CType(sender, DataGridView)
         GRD_ValidateEdit(e.RowIndex, e.ColumnIndex, ths)
     End Sub

@@ -688,7 +688,7 @@ Friend Class frmGenyuZaiko
 	End Sub
 	
 	''' <summary>
-	''' This runs for every validated cell, changed or not. A code in column 1 refreshes the name in
+	''' This runs for every edited or left cell, changed or not. A code in column 1 refreshes the name in
 	''' column 0, then the sums are recomputed.
 	''' </summary>
 	Private Sub ValidateEdit(ByVal Row As Integer, ByVal Col As Integer, ByRef GRD As DataGridView)
@@ -1267,7 +1267,7 @@ ErrorHandle:
         Call MouseDown_Renamed(Button, hti.RowIndex, hti.ColumnIndex, GRD)
     End Sub
 
-    Private Sub GRDYUSOJO_CellValidated(ByVal sender As Object, ByVal eventArgs As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDYUSOJO4.CellValidated, GRDYUSOJO3.CellValidated, GRDYUSOJO2.CellValidated, GRDYUSOJO1.CellValidated
+    Private Sub GRDYUSOJO_CellValidated(ByVal sender As Object, ByVal eventArgs As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDYUSOJO4.CellEndEdit, GRDYUSOJO3.CellEndEdit, GRDYUSOJO2.CellEndEdit, GRDYUSOJO1.CellEndEdit, GRDYUSOJO4.CellLeave, GRDYUSOJO3.CellLeave, GRDYUSOJO2.CellLeave, GRDYUSOJO1.CellLeave
         Dim GRD As DataGridView
         GRD = CType(sender, DataGridView)
         Call ValidateEdit(eventArgs.RowIndex, eventArgs.ColumnIndex, GRD)

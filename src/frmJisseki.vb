@@ -998,10 +998,10 @@ L0:
 		Call GRD_MouseDown(e.Button, ht.RowIndex, ht.ColumnIndex, grd)
     End Sub
 
-	Private Sub GRDSEIYUJO_CellValidated(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDSEIYUJO1.CellValidated
+	Private Sub GRDSEIYUJO_CellValidated(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDSEIYUJO1.CellEndEdit, GRDSEIYUJO1.CellLeave
         Dim grd As DataGridView = sender
-        ' Every validated cell goes through the name lookup, the row addition and the total
-        ' update.
+        ' Every edited or left cell goes through the name lookup, the row addition and the total
+        ' update (Mono commits a value typed on the new row only before CellLeave).
         Call GRDSEIYUJO1_ValidateEdit(e.RowIndex, e.ColumnIndex)
     End Sub
 

@@ -1018,7 +1018,7 @@ ERR_Renamed:
     End Sub
 
     ''' <summary>
-    ''' Returns True when s equals column 0 of any row other than r. A blank s returns False.
+    ''' Returns True when s equals column 1 of any row other than r. A blank s returns False.
     ''' </summary>
     Private Function Chofuku(ByRef s As String, ByRef r As Integer, ByRef GRD As DataGridView) As Boolean
         Dim C As Integer
@@ -1055,7 +1055,7 @@ FOUND:
         Call MouseDown_Renamed(e.Button, hti.RowIndex, hti.ColumnIndex, grd)
     End Sub
 
-    Private Sub GRDSEIYUJO_CellValidated(sender As Object, e As DataGridViewCellEventArgs) Handles GRDSEIYUJO2.CellValidated, GRDSEIYUJO1.CellValidated
+    Private Sub GRDSEIYUJO_CellValidated(sender As Object, e As DataGridViewCellEventArgs) Handles GRDSEIYUJO2.CellEndEdit, GRDSEIYUJO1.CellEndEdit, GRDSEIYUJO2.CellLeave, GRDSEIYUJO1.CellLeave
         Dim grd As DataGridView = CType(sender, DataGridView)
         Call VaridateEdit(e.RowIndex, e.ColumnIndex, grd)
     End Sub
