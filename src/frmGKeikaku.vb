@@ -34,6 +34,9 @@ Friend Class frmGKeikaku
     Private Sub frmGKeikaku_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
         ' "301" shows oil-type names with barrels; any other mType shows plain names with tonnes.
         ' Set here rather than in ClearForm, so the headers follow mType on each activation.
+        ' Mono raises an MDI child's first Activated before Load has added the columns; Load
+        ' raises it again at its end.
+        If Not Created Then Exit Sub
         If mType = "301" Then
             GRDTSUMIDEN1.Columns("G1C01").HeaderText = "油種名称"
             GRDTSUMIDEN1.Columns("G1C06").HeaderText = "船積数量(b)"
@@ -120,6 +123,7 @@ Friend Class frmGKeikaku
         Call ClearForm() '// フォームをクリア
 
         Call MoveFrm(Me)
+        OnActivated(System.EventArgs.Empty)
     End Sub
     Private Sub ClearForm()
 
@@ -728,10 +732,10 @@ ErrorHandler_Renamed:
 
 
     ''' <summary>
-    ''' CellValidated fires on every cell exit, so names are looked up again even when nothing
-    ''' changed.
+    ''' Runs when an edit ends, once the typed value is in the cell (Mono raises CellValidated
+    ''' before that).
     ''' </summary>
-    Private Sub GRDTSUMIDEN1_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDTSUMIDEN1.CellValidated
+    Private Sub GRDTSUMIDEN1_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDTSUMIDEN1.CellEndEdit
         Dim GRD As System.Windows.Forms.DataGridView = sender
         GRD_ValidateEdit(e.RowIndex, e.ColumnIndex, GRD)
 

@@ -201,6 +201,9 @@ Partial Friend Class frmStart
         MaximizeBox = False
         MinimizeBox = False
         OnActivated(System.EventArgs.Empty)
+        ' Mono raises no Activated when the start screen becomes the active child again after a
+        ' report form closes; frmMain's MdiChildActivate does come then.
+        AddHandler frmMain.MdiChildActivate, Sub() If frmMain.ActiveMdiChild Is Me Then OnActivated(System.EventArgs.Empty)
 	End Sub
 	
 	Private Sub InsertMDB(ByRef Tbl As String, ByRef strFileName As String)

@@ -1068,7 +1068,7 @@ Err_:
         GRD_MouseDown(e.Button, row, col, dg)
     End Sub
 
-    Private Sub GRDTSUMIDEN1_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDTSUMIDEN1.CellValidated
+    Private Sub GRDTSUMIDEN1_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDTSUMIDEN1.CellEndEdit
         Dim dg As DataGridView = sender
 
         GRD_ValidateEdit(e.RowIndex, e.ColumnIndex)

@@ -973,7 +973,7 @@ GoodbyeErr:
 
     End Sub
 
-    Private Sub GRDYUNYU_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDYUNYU3.CellValidated, GRDYUNYU2.CellValidated, GRDYUNYU1.CellValidated
+    Private Sub GRDYUNYU_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDYUNYU3.CellEndEdit, GRDYUNYU2.CellEndEdit, GRDYUNYU1.CellEndEdit
         Call ValidateEdit(e.RowIndex, e.ColumnIndex, CType(sender, System.Windows.Forms.DataGridView))
     End Sub
 

@@ -950,7 +950,7 @@ JumpEnd:
         ' order.
         Call MouseDown_Renamed(e.Button, hit.RowIndex, hit.ColumnIndex, grd)
     End Sub
-    Private Sub GRDYUSYUTU_CellValidated(sender As Object, e As DataGridViewCellEventArgs) Handles GRDYUSYUTU1.CellValidated, GRDYUSYUTU2.CellValidated, GRDYUSYUTU3.CellValidated
+    Private Sub GRDYUSYUTU_CellValidated(sender As Object, e As DataGridViewCellEventArgs) Handles GRDYUSYUTU1.CellEndEdit, GRDYUSYUTU2.CellEndEdit, GRDYUSYUTU3.CellEndEdit
         Dim grd As DataGridView = DirectCast(sender, DataGridView)
         Call ValidateEdit(e.RowIndex, e.ColumnIndex, grd)
     End Sub

@@ -1,0 +1,160 @@
+Imports System.Drawing
+Imports System.Reflection
+Imports prjEdit.My
+
+''' <summary>
+''' Report rows 301, 302, 311, 312, 32 and 33 of the start screen (forms frmGKeikaku, frmTsumiden,
+''' frmYunyuJisseki, frmYusyutuJisseki), used as a person uses them: start screen buttons, typing
+''' into the grids, right-clicks, keys, the form's buttons and the program's message boxes.
+''' </summary>
+Public Class ReportsATest
+
+    ''' <summary>A start screen row: its type, button index, weekly or daily, file tag, a valid detail line and, per field of that line, the grid column it is typed into (-1: not typed).</summary>
+    Private Class Row
+        Public Type As String, Index As Integer, Weekly As Boolean, Tag As String, Line As String, Cols() As Integer, NameCol As Integer
+        Public Sub New(t As String, i As Integer, w As Boolean, g As String, l As String, nameCol As Integer, ParamArray c() As Integer)
+            Type = t : Index = i : Weekly = w : Tag = g : Line = l : Cols = c : Me.NameCol = nameCol
+        End Sub
+    End Class
+
+    Private Shared ReadOnly Col30 As Integer() = {-1, 2, 3, 4, -1, 1, 5, 7, 9, 11, 13, 14, 15, 16, 18}
+    Private Shared ReadOnly Col31 As Integer() = {-1, 2, 3, 4, -1, 1, 5, 7, 9, 11, 13, 14, 15, 16, 18, 20}
+    Private Shared ReadOnly Col3x As Integer() = {-1, 0, 1, 2, -1, 4, 6, 7, 9}
+    Private Const L301 = "301,2025,03,01,101,101,300000,101,0001,101,101,2025,03,20,101001"
+    Private Const L302 = "302,2025,03,01,101,11,45000,104,0004,104,104,2025,03,18,101002"
+    Private Const L311 = "311,2025,03,01,101,102,250000,102,0002,102,102,2025,03,21,101001,3"
+    Private Const L312 = "312,2025,03,01,101,12,40000,104,0004,104,201,2025,03,19,101002,2"
+    Private Const L321 = "321,2025,03,01,101,101001,101,250000,0001"
+    Private Const L331 = "331,2025,03,01,101,101001,101,1000,410"
+
+    Private Shared ReadOnly Rows As New Dictionary(Of String, Row) From {
+        {"301", New Row("301", 0, True, "w0a", L301, 0, Col30)},
+        {"302", New Row("302", 1, True, "w0b", L302, 0, Col30)},
+        {"311", New Row("311", 2, True, "w01", L311, 0, Col31)},
+        {"312", New Row("312", 3, True, "w02", L312, 0, Col31)},
+        {"32", New Row("32", 4, True, "w03", L321, 5, Col3x)},
+        {"33", New Row("33", 5, True, "w04", L331, 5, Col3x)},
+        {"311d", New Row("311", 0, False, "d01", L311, 0, Col31)},
+        {"312d", New Row("312", 1, False, "d02", L312, 0, Col31)},
+        {"32d", New Row("32", 2, False, "d03", L321, 5, Col3x)},
+        {"33d", New Row("33", 3, False, "d04", L331, 5, Col3x)}}
+
+    Public Shared ReadOnly Property AllRows As IEnumerable(Of Object())
+        Get
+            Return Rows.Keys.Select(Function(k) New Object() {k})
+        End Get
+    End Property
+
+    ' ---- the start screen and the report forms as a person uses them ----
+
+    Private Shared Function Start() As prjEdit.frmStart
+        Reset()
+        StartProgram()
+        Return MyProject.Forms.frmStart
+    End Function
+
+    ''' <summary>Picks the row's date on the start screen and clicks one of its buttons (New, Edit, Zero).</summary>
+    Private Shared Sub ClickRow(r As Row, button As String, day As Date)
+        Ui(Sub()
+               Dim s = MyProject.Forms.frmStart
+               If r.Weekly Then s.Option1.Checked = True : s.DTWeek.Value = day Else s.Option2.Checked = True : s.DtDay.Value = day
+               Dim name = If(r.Weekly, button, button.Replace("New", "ND").Replace("Edit", "ED").Replace("Zero", "ZeroD")) & r.Index
+               Dim cbo = CType(s.Controls.Find(If(r.Weekly, "cboR", "cboD") & r.Index, True)(0), ComboBox)
+               If button = "cmdEdit" Then cbo.SelectedItem = day.ToString("yyyy/MM/dd")
+               CType(s.Controls.Find(name, True)(0), Button).PerformClick()
+           End Sub)
+        Pump(300)
+    End Sub
+
+    Private Shared Function ComboDates(r As Row) As String()
+        Dim l As String() = Nothing
+        Ui(Sub() l = CType(MyProject.Forms.frmStart.Controls.Find(If(r.Weekly, "cboR", "cboD") & r.Index, True)(0), ComboBox).Items.Cast(Of Object).Select(Function(o) o.ToString()).ToArray())
+        Return l
+    End Function
+
+    Private Shared Function Report() As Form
+        Dim f As Form = Nothing
+        Ui(Sub() f = MyProject.Forms.frmMain.ActiveMdiChild)
+        Return f
+    End Function
+
+    Private Shared Function Grid(f As Form, Optional n As Integer = 1) As DataGridView
+        Dim prefix = New Dictionary(Of String, String) From {{"frmGKeikaku", "GRDTSUMIDEN"}, {"frmTsumiden", "GRDTSUMIDEN"}, {"frmYunyuJisseki", "GRDYUNYU"}, {"frmYusyutuJisseki", "GRDYUSYUTU"}}(f.Name)
+        Return CType(f.Controls.Find(prefix & n, True)(0), DataGridView)
+    End Function
+
+    ''' <summary>Types a value into a cell as a person does: select it, edit, type, then move on.</summary>
+    Private Shared Sub Type(g As DataGridView, col As Integer, row As Integer, text As String)
+        Ui(Sub()
+               g.FindForm().Activate()
+               g.Focus()
+               g.CurrentCell = g(col, row)
+               g.BeginEdit(True)
+               g.EditingControl.Text = text
+               g.CurrentCell = g(If(col = 0, 1, 0), row)
+           End Sub)
+    End Sub
+
+    ''' <summary>Types the fields of a report line into a grid row by the row's column map.</summary>
+    Private Shared Sub TypeLine(g As DataGridView, r As Row, line As String, row As Integer)
+        Dim f = line.Split(","c)
+        For i = 1 To f.Length - 1
+            If r.Cols(i) >= 0 Then Type(g, r.Cols(i), row, f(i))
+        Next
+    End Sub
+
+    Private Shared Function Cell(g As DataGridView, col As Integer, row As Integer) As String
+        Dim v As String = Nothing
+        Ui(Sub() v = CStr(g(col, row).Value))
+        Return v
+    End Function
+
+    Private Shared Function ReportFile(r As Row, day As Date) As String
+        Return Path.Combine(DataDir, "KI" & day.ToString("yyyyMMdd") & Kigyo & "-" & r.Tag & ".csv")
+    End Function
+
+    Private Shared Function Header(r As Row, day As Date) As String
+        Dim code = New Dictionary(Of String, String) From {{"301", "30A"}, {"302", "30B"}, {"311", "31A"}, {"312", "31B"}, {"32", "32A"}, {"33", "33A"}}(r.Type)
+        Return If(r.Weekly, "31", "32") & "," & day.ToString("yyyy,MM,dd") & "," & Kigyo & ",山田,需給部,03-0000-0000," & Now.ToString("yyyy,MM,dd") & "," & code
+    End Function
+
+    Private Shared ReadOnly Day1 As New Date(2025, 3, 1)
+    Private Shared ReadOnly Day2 As New Date(2025, 3, 8)
+
+    ' ---- the jobs ----
+
+    ''' <summary>J3 新規 → typed row → J7 更新 → file; J4 更新 from the combo → rows and names; J5 ｾﾞﾛ報告 → header-only file listed in the combo.</summary>
+    <Theory, MemberData(NameOf(AllRows))>
+    Public Sub NewFillSaveReopenAndZeroReport(key As String)
+        Dim r = Rows(key)
+        Start()
+        ClickRow(r, "cmdNew", Day1)
+        Dim f = Report()
+        Dim g = Grid(f)
+        Assert.Equal(1, g.Rows.Count)
+        TypeLine(g, r, r.Line, 0)
+        Assert.False(String.IsNullOrEmpty(Cell(g, r.NameCol, 0)))
+        Ui(Sub() CType(f.Controls.Find("Command1", True)(0), Button).PerformClick())
+        Pump(300)
+        Assert.Contains("正常に更新されました", Messages)
+        Assert.Equal({Header(r, Day1), r.Line}, File.ReadAllLines(ReportFile(r, Day1)))
+        Ui(Sub() Assert.True(f.IsDisposed OrElse Not f.Visible))
+
+        Assert.Contains("2025/03/01", ComboDates(r))
+        ClickRow(r, "cmdEdit", Day1)
+        f = Report()
+        g = Grid(f)
+        Dim fields = r.Line.Split(","c)
+        For i = 1 To fields.Length - 1
+            If r.Cols(i) >= 0 Then Assert.Equal(fields(i), Cell(g, r.Cols(i), 0))
+        Next
+        Assert.False(String.IsNullOrEmpty(Cell(g, r.NameCol, 0)))
+        Ui(Sub() f.Close())
+
+        Messages.Clear()
+        ClickRow(r, "cmdZero", Day2)
+        Assert.Contains("ｾﾞﾛ報告として作成しました", String.Join("|", Messages))
+        Assert.Equal({Header(r, Day2)}, File.ReadAllLines(ReportFile(r, Day2)))
+        Assert.Contains("2025/03/08", ComboDates(r))
+    End Sub
+End Class
