@@ -168,9 +168,6 @@ Friend Class frmHojo
 		'　処理概要　：緊急時臨時報告書入力システムメニュー画面の呼び出し
 		'------------------------------------------------------------------------
 		frmStart.Show()
-		' Mono raises no Activated on the start screen when this MDI child closes, so the start
-		' screen's settings and date lists are refreshed here.
-		frmStart.frmStart_Activated(Me, New System.EventArgs())
 		Me.Close()
 	End Sub
 

@@ -9,7 +9,7 @@ Partial Friend Class frmStart
 	''' Runs on every activation, not only the first. Labels, file lists and button states therefore
 	''' pick up settings and files changed on other screens.
 	''' </summary>
-	Friend Sub frmStart_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
+	Private Sub frmStart_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
 		' Mono raises an MDI child's first Activated while its window is made, before Load has read
 		' the settings; Load raises it again at its end.
 		If Not Created Then Exit Sub

@@ -454,8 +454,6 @@ ErrorHandler:
         '//Add 160120
         frmMain.mnuCsv.Enabled = False
         frmStart.Show()
-        ' Mono raises no Activated when the start screen becomes the active child again, so its lists are refreshed here.
-        frmStart.frmStart_Activated(frmStart, New System.EventArgs())
 
     End Sub
 
