@@ -747,7 +747,8 @@ ErrorHandler_Renamed:
         GRDTSUMIDEN1_KeyDown(e.KeyCode, e.Shift)
     End Sub
 
-    Private Sub GRDTSUMIDEN1_CellLeave(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDTSUMIDEN1.CellLeave
+    ' Kept when an edit begins: Mono raises CellLeave only after CellValueChanged.
+    Private Sub GRDTSUMIDEN1_CellLeave(sender As Object, e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles GRDTSUMIDEN1.CellBeginEdit
         Try
             '// 移動元セルの列・行インデックスを記憶しておく
             fromCol = e.ColumnIndex
@@ -760,8 +761,8 @@ ErrorHandler_Renamed:
 
     Private Sub GRDTSUMIDEN1_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles GRDTSUMIDEN1.CellValueChanged
 
-        ' Both values start at 0, so until a cell has been left, value changes do not set
-        ' mblnEdit. Leaving cell (0,0) has the same effect on the next change.
+        ' Both values start at 0, so until a cell has been edited, value changes do not set
+        ' mblnEdit. An edit of cell (0,0) has the same effect.
         If fromRow = 0 AndAlso fromCol = 0 Then Exit Sub
 
         mblnEdit = True

@@ -14,7 +14,7 @@ Partial Friend Class frmTsumiden
     Dim mblnUpdate As Boolean
 
     ''' <summary>
-    ''' Column and row of the cell last left, used to filter CellValueChanged.
+    ''' Column and row of the cell last edited, used to filter CellValueChanged.
     ''' </summary>
     Dim fromCol As Integer
     Dim fromRow As Integer
@@ -1080,7 +1080,8 @@ Err_:
         GRD_KeyDown(e.KeyCode, e.Shift)
     End Sub
 
-    Private Sub GRDTSUMIDEN1_CellLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDTSUMIDEN1.CellLeave
+    ' Kept when an edit begins: Mono raises CellLeave only after CellValueChanged.
+    Private Sub GRDTSUMIDEN1_CellLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles GRDTSUMIDEN1.CellBeginEdit
         Try
             fromCol = e.ColumnIndex
             fromRow = e.RowIndex
@@ -1091,9 +1092,9 @@ Err_:
     End Sub
 
     Private Sub GRDTSUMIDEN1_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDTSUMIDEN1.CellValueChanged
-        ' fromRow and fromCol start at 0 and change only in CellLeave. Value changes made before
-        ' any cell has been left, such as filling the grid on load, therefore do not mark the
-        ' screen as edited.
+        ' fromRow and fromCol start at 0 and change only when an edit begins. Value changes made
+        ' before any cell has been edited, such as filling the grid on load, therefore do not
+        ' mark the screen as edited.
         If fromRow = 0 AndAlso fromCol = 0 Then Exit Sub
         mblnEdit = True
     End Sub

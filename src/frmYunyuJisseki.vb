@@ -5,7 +5,7 @@ Friend Class frmYunyuJisseki
 	Dim mstrErr As String
 	Dim mblnUpdate As Boolean
 	''' <summary>
-	''' These hold the last cell left in GRDYUNYU1 and start at 0.
+	''' These hold the last cell edited in any of the three grids and start at 0.
 	''' </summary>
 	Dim fromCol As Integer
 	Dim fromRow As Integer
@@ -994,7 +994,8 @@ GoodbyeErr:
         Dim tmpShift As Boolean = e.Shift
         Call KeyDown_Renamed(tmpKeyCode, tmpShift, CType(sender, System.Windows.Forms.DataGridView))
     End Sub
-    Private Sub GRDTSUMIDEN1_CellLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDYUNYU1.CellLeave, GRDYUNYU2.CellLeave, GRDYUNYU3.CellLeave
+    ' Kept when an edit begins: Mono raises CellLeave only after CellValueChanged.
+    Private Sub GRDTSUMIDEN1_CellLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles GRDYUNYU1.CellBeginEdit, GRDYUNYU2.CellBeginEdit, GRDYUNYU3.CellBeginEdit
         Try
             'マウスでクリックしただけの時は、セルの値に変更はないので、
             '検証しないようにする

@@ -959,9 +959,10 @@ JumpEnd:
         Call KeyDown_Renamed(e.KeyCode, e.Shift, grd)
     End Sub
     ''' <summary>
-    ''' Records the last cell left in each grid for the edited check in CellValueChanged.
+    ''' Records the last cell edited in each grid for the edited check in CellValueChanged, when
+    ''' the edit begins: Mono raises CellLeave only after CellValueChanged.
     ''' </summary>
-    Private Sub GRDTSUMIDEN1_CellLeave(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDYUSYUTU1.CellLeave, GRDYUSYUTU2.CellLeave, GRDYUSYUTU3.CellLeave
+    Private Sub GRDTSUMIDEN1_CellLeave(sender As Object, e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles GRDYUSYUTU1.CellBeginEdit, GRDYUSYUTU2.CellBeginEdit, GRDYUSYUTU3.CellBeginEdit
         Try
             Select Case DirectCast(sender, DataGridView).Name
                 Case GRDYUSYUTU1.Name
@@ -981,9 +982,9 @@ JumpEnd:
     Private Sub GRDTSUMIDEN1_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles GRDYUSYUTU1.CellValueChanged, GRDYUSYUTU2.CellValueChanged, GRDYUSYUTU3.CellValueChanged
         Select Case DirectCast(sender, DataGridView).Name
             Case GRDYUSYUTU1.Name
-                ' Until a cell of this grid has been left, the stored position stays at (0,0), so
+                ' Until a cell of this grid has been edited, the stored position stays at (0,0), so
                 ' value changes made while the grids are filled do not mark the screen as edited.
-                ' A change made right after leaving cell (0,0) is ignored too.
+                ' An edit of cell (0,0) is ignored too.
                 If fromRow1 = 0 AndAlso fromCol1 = 0 Then Exit Sub
             Case GRDYUSYUTU2.Name
                 If fromRow2 = 0 AndAlso fromCol2 = 0 Then Exit Sub

@@ -47,11 +47,62 @@ Public Class ReportsATest
 
     ' ---- the start screen and the report forms as a person uses them ----
 
-    Private Shared Function Start() As prjEdit.frmStart
+    ''' <summary>Starts the program on fresh settings; a report of the row, if given, is in the data folder first.</summary>
+    Private Shared Sub Start(Optional r As Row = Nothing, Optional line As String = Nothing)
         Reset()
+        If r IsNot Nothing Then File.WriteAllLines(ReportFile(r, Day1), {Header(r, Day1), line})
         StartProgram()
-        Return MyProject.Forms.frmStart
+    End Sub
+
+    ''' <summary>Runs xdotool (real mouse and keyboard on the X display), then lets the program work.</summary>
+    Private Shared Sub X(args As String)
+        Dim p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", args) With {.UseShellExecute = False})
+        p.WaitForExit()
+        Settle()
+    End Sub
+
+    ''' <summary>A real mouse click at a point of a control (button 1 left, 3 right).</summary>
+    Private Shared Sub Click(c As Control, pt As Point, Optional button As Integer = 1)
+        Ui(Sub() pt = c.PointToScreen(pt))
+        X("mousemove " & pt.X & " " & pt.Y & " click " & button)
+    End Sub
+
+    Private Shared Function CellPoint(g As DataGridView, col As Integer, row As Integer) As Point
+        Dim rc As Rectangle
+        Ui(Sub()
+               g.FirstDisplayedScrollingColumnIndex = col
+               rc = g.GetCellDisplayRectangle(col, row, False)
+           End Sub)
+        Return New Point(rc.X + rc.Width \ 2, rc.Y + rc.Height \ 2)
     End Function
+
+    Private Shared Pending As Integer
+
+    ''' <summary>Acts on a modal dialog of the program (code list, calendar) as soon as it is shown.</summary>
+    Private Shared Sub WhenShown(Of T As Form)(act As Action(Of T))
+        Threading.Interlocked.Increment(Pending)
+        Ui(Sub()
+               Dim tm As New System.Windows.Forms.Timer With {.Interval = 100}
+               AddHandler tm.Tick, Sub()
+                                       Dim d = System.Windows.Forms.Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible)
+                                       If d Is Nothing Then Return
+                                       tm.Dispose()
+                                       act(d)
+                                       Threading.Interlocked.Decrement(Pending)
+                                   End Sub
+               tm.Start()
+           End Sub)
+    End Sub
+
+    ''' <summary>Pumps in short turns (a modal dialog ends only between them) until no dialog is awaited and the condition holds, at most 5 s.</summary>
+    Private Shared Sub Settle(Optional cond As Func(Of Boolean) = Nothing)
+        Dim until = Now.AddSeconds(5), ok = False
+        Do
+            Pump(100)
+            Ui(Sub() ok = Pending = 0 AndAlso (cond Is Nothing OrElse cond()))
+        Loop Until ok OrElse Now > until
+        Pump(100)
+    End Sub
 
     ''' <summary>Picks the row's date on the start screen and clicks one of its buttons (New, Edit, Zero).</summary>
     Private Shared Sub ClickRow(r As Row, button As String, day As Date)
@@ -156,5 +207,91 @@ Public Class ReportsATest
         Assert.Contains("ｾﾞﾛ報告として作成しました", String.Join("|", Messages))
         Assert.Equal({Header(r, Day2)}, File.ReadAllLines(ReportFile(r, Day2)))
         Assert.Contains("2025/03/08", ComboDates(r))
+    End Sub
+
+    ''' <summary>J7 (Ctrl+S) on a report with a wrong code and a wrong quantity: cells coloured, findings in the error list (a click selects the cell), No to saving keeps the file as it was. For 311/312 the findings used to end in 「ヘッダ部が破損」.</summary>
+    <Theory, InlineData("301", 1), InlineData("311", 1), InlineData("32", 6), InlineData("33", 6)>
+    Public Sub CheckShowsFindingsAndSavesNothingOnNo(key As String, codeCol As Integer)
+        Dim r = Rows(key)
+        Dim f = r.Line.Split(","c)
+        Dim codeField = Array.IndexOf(r.Cols, codeCol), qtyField = If(r.Cols(6) = 5, 6, 7), qtyCol = r.Cols(qtyField)
+        f(codeField) = "999" : f(qtyField) = "0"
+        Dim bad = String.Join(",", f)
+        Start(r, bad)
+        ClickRow(r, "cmdEdit", Day1)
+        Dim g = Grid(Report())
+        Answers.Enqueue(MsgBoxResult.Yes)   ' 画面内の情報は修正されていません 更新しますか?
+        Answers.Enqueue(MsgBoxResult.No)    ' エラーが存在しますが保存しますか？
+        Click(g, CellPoint(g, qtyCol, 0))
+        X("key ctrl+s")
+        Settle(Function() MyProject.Forms.frmMain.GRDERR.Rows.Count > 0)
+        Assert.Contains("エラーが存在しますが保存しますか？", Messages)
+        Assert.DoesNotContain(Messages, Function(m) m.Contains("ヘッダ部が破損"))
+        Ui(Sub()
+               Assert.Equal(ERRBKCOLOR, g(codeCol, 0).Style.BackColor)
+               Assert.Equal(ERRBKCOLOR, g(qtyCol, 0).Style.BackColor)
+           End Sub)
+        Dim e As DataGridView = Nothing, found As String() = Nothing
+        Ui(Sub()
+               e = MyProject.Forms.frmMain.GRDERR
+               found = e.Rows.Cast(Of DataGridViewRow).Select(Function(x) CStr(x.Cells(4).Value)).ToArray()
+           End Sub)
+        Assert.True(2 = found.Length, String.Join("|", Messages))
+        Dim want = New Point(If(found(0).Contains("量が"), qtyCol, codeCol), 0)
+        Click(e, CellPoint(e, 4, 0))
+        Ui(Sub() Assert.Equal(want, g.CurrentCellAddress))
+        Assert.Equal({Header(r, Day1), bad}, File.ReadAllLines(ReportFile(r, Day1)))
+    End Sub
+
+    ''' <summary>J6: right-click on a code cell → code list, the pick and its name land; right-click on a date cell → calendar, the pick lands; Delete asks, then removes the row.</summary>
+    <Theory, InlineData("301"), InlineData("311"), InlineData("32"), InlineData("33")>
+    Public Sub RightClickPicksAndDeleteRow(key As String)
+        Dim r = Rows(key)
+        Start()
+        ClickRow(r, "cmdNew", Day1)
+        Dim g = Grid(Report())
+        Dim codeCol = If(r.NameCol = 0, 1, 6), dateCol = r.Cols(1)
+        WhenShown(Of prjEdit.frmMaster)(Sub(m) m.List1.SelectedIndex = 1)
+        Click(g, CellPoint(g, codeCol, 0), 3)
+        Settle(Function() g(codeCol, 0).Value IsNot Nothing)
+        Assert.Equal("102", Cell(g, codeCol, 0))
+        Assert.Equal("アラビアンミディアム", Cell(g, r.NameCol, 0))
+        WhenShown(Of prjEdit.frmCalender)(Sub(c)
+                                              c.MV.SetDate(New Date(2025, 3, 15))
+                                              GetType(MonthCalendar).GetMethod("OnDateSelected", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c.MV, {New DateRangeEventArgs(c.MV.SelectionStart, c.MV.SelectionEnd)})
+                                          End Sub)
+        Click(g, CellPoint(g, dateCol + 1, 0), 3)
+        Settle(Function() g(dateCol, 0).Value IsNot Nothing)
+        Assert.Equal({"2025", "03", "15"}, {Cell(g, dateCol, 0), Cell(g, dateCol + 1, 0), Cell(g, dateCol + 2, 0)})
+        Answers.Enqueue(MsgBoxResult.Yes)
+        Click(g, CellPoint(g, codeCol, 0))
+        X("key Delete")
+        Settle(Function() g.Rows.Count = 1)
+        Assert.Contains("現在選択されている行を削除しますか?", Messages)
+        Ui(Sub() Assert.Equal(1, g.Rows.Count))
+    End Sub
+
+    ''' <summary>J9: 閉じる after an edit asks (Ctrl+Q answered No keeps the form, the button answered Yes closes it), the start screen comes back, Init.ini holds the window state, and the next open reads it.</summary>
+    <Theory, InlineData("301"), InlineData("311"), InlineData("32"), InlineData("33")>
+    Public Sub CloseAsksAndKeepsWindowPosition(key As String)
+        Dim r = Rows(key)
+        Start()
+        ClickRow(r, "cmdNew", Day1)
+        Dim f = Report(), g = Grid(f)
+        Type(g, r.Cols(6), 0, "100")
+        Answers.Enqueue(MsgBoxResult.No)
+        Click(g, CellPoint(g, r.Cols(6), 0))
+        X("key ctrl+q")
+        Assert.Contains("画面内は編集されていますが、破棄して終了しますか?", Messages)
+        Ui(Sub() Assert.True(f.Visible))
+        Answers.Enqueue(MsgBoxResult.Yes)
+        Ui(Sub() CType(f.Controls.Find("Command3", True)(0), Button).PerformClick())
+        Settle()
+        Assert.True(2 = Messages.Count, String.Join("|", Messages))
+        Ui(Sub() Assert.Same(MyProject.Forms.frmStart, MyProject.Forms.frmMain.ActiveMdiChild))
+        Dim ini = File.ReadAllText(Path.Combine(ConfigDir, "Init.ini"))
+        Assert.Matches("\[" & f.Name & "\]\s+WindowState=2", ini)
+        ClickRow(r, "cmdNew", Day2)
+        Ui(Sub() Assert.Equal(FormWindowState.Maximized, MyProject.Forms.frmMain.ActiveMdiChild.WindowState))
     End Sub
 End Class
