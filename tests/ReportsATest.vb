@@ -294,4 +294,42 @@ Public Class ReportsATest
         ClickRow(r, "cmdNew", Day2)
         Ui(Sub() Assert.Equal(FormWindowState.Maximized, MyProject.Forms.frmMain.ActiveMdiChild.WindowState))
     End Sub
+
+    ''' <summary>frmYunyuJisseki: an edit on tab 2 or 3 is an edit (閉じる asks before discarding it); a cell does not go into editing while Shift is held (GetAsyncKeyState, answered from the X keyboard).</summary>
+    <Theory, InlineData(2), InlineData(3)>
+    Public Sub YunyuJissekiSeesEditsOnTabs2And3AndShiftStopsEditing(tab As Integer)
+        Start()
+        ClickRow(Rows("32"), "cmdNew", Day1)
+        Dim f = Report(), g = Grid(f, tab)
+        Ui(Sub() CType(f.Controls.Find("TABMAIN", True)(0), TabControl).SelectedIndex = tab - 1)
+        X("keydown shift")
+        Ui(Sub()
+               g.CurrentCell = g(7, 0)
+               g.BeginEdit(True)
+               Assert.False(g.IsCurrentCellInEditMode)
+           End Sub)
+        X("keyup shift")
+        Type(g, 7, 0, "30000")
+        Answers.Enqueue(MsgBoxResult.No)
+        X("key ctrl+q")
+        Assert.Contains("画面内は編集されていますが、破棄して終了しますか?", Messages)
+        Ui(Sub() Assert.True(f.Visible))
+    End Sub
+
+    ''' <summary>J7: when the report file cannot be written, the failure is told, 「正常に更新されました」 does not follow and the form stays open.</summary>
+    <Fact>
+    Public Sub SaveFailureIsNotReportedAsSuccess()
+        Dim r = Rows("301")
+        Start()
+        ClickRow(r, "cmdNew", Day1)
+        Dim f = Report()
+        TypeLine(Grid(f), r, r.Line, 0)
+        Diagnostics.Process.Start("ln", "-s /nonexistent/dir/x.csv " & ReportFile(r, Day1)).WaitForExit()   ' the report file cannot be written
+        Ui(Sub() CType(f.Controls.Find("Command1", True)(0), Button).PerformClick())
+        Settle(Function() Messages.Count >= 2 AndAlso Not System.Windows.Forms.Application.OpenForms.Cast(Of Form).Any(Function(m) m.GetType().Name = "MessageBoxForm" AndAlso m.Visible))
+        Pump(500)
+        Assert.Contains("データベースの更新に失敗しました", Messages)
+        Assert.DoesNotContain("正常に更新されました", Messages)
+        Ui(Sub() Assert.True(f.Visible))
+    End Sub
 End Class
