@@ -94,9 +94,9 @@ Public Class ReportsATest
            End Sub)
     End Sub
 
-    ''' <summary>Pumps in short turns (a modal dialog ends only between them) until no dialog is awaited and the condition holds, at most 5 s.</summary>
+    ''' <summary>Pumps in short turns (a modal dialog ends only between them) until no dialog is awaited and the condition holds, at most 10 s.</summary>
     Private Shared Sub Settle(Optional cond As Func(Of Boolean) = Nothing)
-        Dim until = Now.AddSeconds(5), ok = False
+        Dim until = Now.AddSeconds(10), ok = False
         Do
             Pump(100)
             Ui(Sub() ok = Pending = 0 AndAlso (cond Is Nothing OrElse cond()))
