@@ -27,13 +27,13 @@ Public Class MenusTest
            End Sub)
     End Sub
 
-    ''' <summary>Picks Folder in Mono's folder dialog as a user would: My Computer, then each folder down the tree, then OK.</summary>
+    ''' <summary>Picks Folder in Mono's folder dialog as a user would: My Computer, the mounted folder that holds it, then each folder down the tree, then OK.</summary>
     Private Shared Sub PickFolder(ByVal Dialog As Form, ByVal Folder As String)
         Dim tree = Dialog.Controls.OfType(Of TreeView).Single()
         Dim node = tree.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) CStr(n.Tag) = "MyComputer://")
         node.Expand()
-        node = node.Nodes(0)
-        For Each part In Folder.Split("/"c).Where(Function(p) p <> "")
+        node = node.Nodes.Cast(Of TreeNode).Where(Function(n) Folder.StartsWith(CStr(n.Tag))).OrderBy(Function(n) CStr(n.Tag).Length).Last()
+        For Each part In Folder.Substring(CStr(node.Tag).Length).Split("/"c).Where(Function(p) p <> "")
             node.Expand()
             node = node.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = part)
         Next

@@ -35,7 +35,7 @@ Public Class SendTest
         Return f
     End Function
 
-    ''' <summary>Adds the files through ﾌｧｲﾙ追加 (answering the file dialog) and presses 送信/作成.</summary>
+    ''' <summary>Adds the files through ﾌｧｲﾙ追加 (answering the file dialog, opened in the files' folder, until it closes) and presses 送信/作成.</summary>
     Private Sub Send(ByVal Dlg As OpenFileDialog, ByVal Add As Button, ByVal Go As Button, ParamArray Files() As String)
         For Each file In Files
             Ui(Sub()
@@ -43,12 +43,13 @@ Public Class SendTest
                    AddHandler tm.Tick, Sub()
                                            Dim form As Form = Field(Dlg, "form")
                                            If form Is Nothing OrElse Not form.Visible Then Return
-                                           tm.Stop()
                                            CType(Field(Dlg, "fileNameComboBox"), ComboBox).Text = file
                                            CType(Field(Dlg, "openSaveButton"), Button).PerformClick()
                                        End Sub
                    tm.Start()
+                   Dlg.InitialDirectory = Path.GetDirectoryName(file)
                    Add.PerformClick()
+                   tm.Dispose()
                End Sub)
         Next
         Ui(Sub() Go.PerformClick())
