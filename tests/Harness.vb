@@ -101,6 +101,13 @@ Friend Module Harness
         Next
     End Sub
 
+    ''' <summary>The value of a grid cell, read on the UI thread.</summary>
+    Public Function Cell(ByVal Grid As DataGridView, ByVal Col As Integer, ByVal Row As Integer) As String
+        Dim v As String = Nothing
+        Ui(Sub() v = CStr(Grid(Col, Row).Value))
+        Return v
+    End Function
+
     ''' <summary>Writes a report file into the data folder, lines joined with CRLF.</summary>
     Public Function WriteReport(ByVal Name As String, ParamArray Lines() As String) As String
         Dim p = Path.Combine(DataDir, Name)

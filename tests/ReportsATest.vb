@@ -154,12 +154,6 @@ Public Class ReportsATest
         Next
     End Sub
 
-    Private Shared Function Cell(g As DataGridView, col As Integer, row As Integer) As String
-        Dim v As String = Nothing
-        Ui(Sub() v = CStr(g(col, row).Value))
-        Return v
-    End Function
-
     Private Shared Function ReportFile(r As Row, day As Date) As String
         Return Path.Combine(DataDir, "KI" & day.ToString("yyyyMMdd") & Kigyo & "-" & r.Tag & ".csv")
     End Function

@@ -40,6 +40,17 @@ Public Class ReportsBTest
         StartProgram()
     End Sub
 
+    ''' <summary>Starts the program on a fresh data folder and presses the row's 新規 for 2025/03/01; the new report form.</summary>
+    Private Shared Function StartNew(type As String) As Form
+        Start()
+        Ui(Sub()
+               Row(type).Dt.Value = New Date(2025, 3, 1)
+               Row(type).NewBtn.PerformClick()
+           End Sub)
+        Pump(500)
+        Return ReportForm()
+    End Function
+
     ''' <summary>Picks the report in the row's combo and presses the row's 更新.</summary>
     Private Shared Sub OpenFromCombo(type As String)
         Ui(Sub()
@@ -72,12 +83,6 @@ Public Class ReportsBTest
         X("key Tab")
     End Sub
 
-    Private Shared Function Cell(g As DataGridView, col As Integer, r As Integer) As String
-        Dim v As String = Nothing
-        Ui(Sub() v = CStr(g(col, r).Value))
-        Return v
-    End Function
-
     ''' <summary>Right-clicks a cell and clicks the entry of the code in the code list that opens.</summary>
     Private Shared Sub PickCode(g As DataGridView, col As Integer, r As Integer, code As String)
         ClickCell(g, col, r, 3)
@@ -104,13 +109,7 @@ Public Class ReportsBTest
     <InlineData("36", "w07", "31", "36A", "1=101001;2=50000;3=1000;4=2000", "千葉製油所", "10=3000", "361,2025,03,01,101001,50000,1000,2000,,,,,,3000,,,,,,,")>
     <InlineData("37", "d05", "32", "37A", "1=101001;2=20000;3=50000;4=1000;5=2000", "千葉製油所", "11=3000", "37,2025,03,01,101001,20000,50000,1000,2000,,,,,,3000,,,,,,,")>
     Public Sub NewSaveReopenAndZeroReport(type As String, tag As String, kind As String, code As String, typed As String, name As String, total As String, lines As String)
-        Start()
-        Ui(Sub()
-               Row(type).Dt.Value = New Date(2025, 3, 1)
-               Row(type).NewBtn.PerformClick()
-           End Sub)
-        Pump(500)
-        Dim f = ReportForm()
+        Dim f = StartNew(type)
         Dim g = Grid(f)
         For Each t In typed.Split(";"c)
             Dim k = t.Split("="c), at = k(0).Split("@"c)
@@ -160,13 +159,7 @@ Public Class ReportsBTest
     <InlineData("36", "2", "原油が不正です")>
     <InlineData("37", "2", "原油処理が不正です")>
     Public Sub CheckColoursFindingsAndSavesNothingOnNo(type As String, qty As String, qtyMsg As String)
-        Start()
-        Ui(Sub()
-               Row(type).Dt.Value = New Date(2025, 3, 1)
-               Row(type).NewBtn.PerformClick()
-           End Sub)
-        Pump(500)
-        Dim f = ReportForm()
+        Dim f = StartNew(type)
         Dim g = Grid(f)
         Dim q = qty.Split("@"c), qc = CInt(q(0)), qr = If(q.Length > 1, CInt(q(1)), 0)
         TypeIn(g, 1, 0, "999999")
