@@ -152,6 +152,8 @@ Friend Class frmHojo
 		'　処理概要　：環境設定画面の呼び出し
 		'------------------------------------------------------------------------
 		frmKankyo.Show()
+		' Mono brings another MDI child forward when this one closes; Windows comes back here.
+		AddHandler frmKankyo.FormClosed, Sub() Activate()
 		Exit Sub
 	End Sub
 
@@ -160,6 +162,7 @@ Friend Class frmHojo
 		'　処理概要　：基本設定画面の呼び出し
 		'------------------------------------------------------------------------
 		frmKihon.Show()
+		AddHandler frmKihon.FormClosed, Sub() Activate()
 		Exit Sub
 	End Sub
 

@@ -239,8 +239,10 @@ Partial Friend Class frmStart
             DTWeek.Enabled = Frame4_0.Enabled
             DtDay.Enabled = Frame4_1.Enabled
             '押下不可の場合、背景色のグレー化適用
-            cboR0.Enabled = Frame4_0.Enabled : If cboR0.Enabled Then cboR0.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005) Else cboR0.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
-            cboD0.Enabled = Frame4_1.Enabled : If cboD0.Enabled Then cboD0.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005) Else cboD0.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+            ' The Window and Control colours by name: Mono turns the VB6 system-colour codes
+            ' &H80000005 and &H8000000F, given to ColorTranslator.FromOle, into near black.
+            cboR0.Enabled = Frame4_0.Enabled : If cboR0.Enabled Then cboR0.BackColor = System.Drawing.SystemColors.Window Else cboR0.BackColor = System.Drawing.SystemColors.Control
+            cboD0.Enabled = Frame4_1.Enabled : If cboD0.Enabled Then cboD0.BackColor = System.Drawing.SystemColors.Window Else cboD0.BackColor = System.Drawing.SystemColors.Control
             cmdND0.Enabled = Frame4_1.Enabled
             cmdED0.Enabled = Frame4_1.Enabled
             cmdZeroD0.Enabled = Frame4_1.Enabled
@@ -309,9 +311,11 @@ Partial Friend Class frmStart
 
     ''' <summary>
     ''' Weekly reports may only be dated on a Saturday. Any other pick is reset to the last accepted
-    ''' Saturday held in Tag, and Tag changes only when a Saturday is chosen.
+    ''' Saturday held in Tag, and Tag changes only when a Saturday is chosen. Mono raises no CloseUp:
+    ''' its drop-down calendar gives the focus back to the picker when it closes (GotFocus), and a
+    ''' date set with the keys is checked when the picker is left (Leave).
     ''' </summary>
-    Private Sub DTWeek_CloseUp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DTWeek.CloseUp
+    Private Sub DTWeek_CloseUp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DTWeek.CloseUp, DTWeek.GotFocus, DTWeek.Leave
         Dim Dt As System.Windows.Forms.DateTimePicker = CType(sender, System.Windows.Forms.DateTimePicker)
 
         If Dt.Name = "DTWeek" Then

@@ -215,6 +215,8 @@ Partial Friend Class frmStart
 	Private Sub cmdHojo_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdHojo.Click
 		' The form is shown modelessly, so the start screen stays usable while it is open.
 		frmHojo.Show()
+		' Mono's Show leaves an MDI child that is open behind the others where it is.
+		frmHojo.Activate()
 	End Sub
 	
 	''' <summary>

@@ -133,10 +133,15 @@ Public Class MenusTest
         Ui(Sub()
                hojo.cmdKankyo.PerformClick()
                Dim k = MyProject.Forms.frmKankyo
+               Assert.Same(k, MyProject.Forms.frmMain.ActiveMdiChild)
                Assert.Equal(DataDir, k.txtDataPath.Text)
                k.txtDataPath.Text = newData
                k.numHoji.Value = 6
                k.cmdOK.PerformClick()
+           End Sub)
+        Pump()
+        Ui(Sub()
+               Assert.Same(hojo, MyProject.Forms.frmMain.ActiveMdiChild)
                hojo.cmdQuit.PerformClick()
            End Sub)
         Pump()
@@ -188,6 +193,7 @@ Public Class MenusTest
         Assert.Contains("TEMP=" & work, ini)
         Assert.DoesNotContain("himitsu", ini)
         Ui(Sub()
+               Assert.Same(hojo, MyProject.Forms.frmMain.ActiveMdiChild)
                Assert.Equal("北斗エネルギー株式会社", MyProject.Forms.frmStart.lblKigyoName.Text)
                hojo.cmdKihon.PerformClick()
                Assert.Equal("himitsu", MyProject.Forms.frmKihon.txtUPassWord.Text)
@@ -202,6 +208,13 @@ Public Class MenusTest
                hojo.cmdFile.PerformClick()
                Dim frm = System.Windows.Forms.Application.OpenForms.OfType(Of frmGenyuSyori).Single()
                Assert.Equal("120000", CStr(frm.GRDSYORI1.Item(3, 0).Value))
+               frm.Close()
+           End Sub)
+        Pump()
+        ' 補助機能 brings the screen forward again, wherever it stands.
+        Ui(Sub()
+               MyProject.Forms.frmStart.cmdHojo.PerformClick()
+               Assert.Same(hojo, MyProject.Forms.frmMain.ActiveMdiChild)
            End Sub)
     End Sub
 

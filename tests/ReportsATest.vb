@@ -54,11 +54,11 @@ Public Class ReportsATest
         StartProgram()
     End Sub
 
-    ''' <summary>Runs xdotool (real mouse and keyboard on the X display), then lets the program work.</summary>
-    Private Shared Sub X(args As String)
+    ''' <summary>Runs xdotool (real mouse and keyboard on the X display), then lets the program work until the condition holds.</summary>
+    Private Shared Sub X(args As String, Optional cond As Func(Of Boolean) = Nothing)
         Dim p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", args) With {.UseShellExecute = False})
         p.WaitForExit()
-        Settle()
+        Settle(cond)
     End Sub
 
     ''' <summary>A real mouse click at a point of a control (button 1 left, 3 right).</summary>
@@ -275,12 +275,12 @@ Public Class ReportsATest
         Type(g, r.Cols(6), 0, "100")
         Answers.Enqueue(MsgBoxResult.No)
         Click(g, CellPoint(g, r.Cols(6), 0))
-        X("key ctrl+q")
+        X("key ctrl+q", Function() Messages.Count = 1)
         Assert.Contains("画面内は編集されていますが、破棄して終了しますか?", Messages)
         Ui(Sub() Assert.True(f.Visible))
         Answers.Enqueue(MsgBoxResult.Yes)
         Ui(Sub() CType(f.Controls.Find("Command3", True)(0), Button).PerformClick())
-        Settle()
+        Settle(Function() Not f.Visible)
         Assert.True(2 = Messages.Count, String.Join("|", Messages))
         Ui(Sub() Assert.Same(MyProject.Forms.frmStart, MyProject.Forms.frmMain.ActiveMdiChild))
         Dim ini = File.ReadAllText(Path.Combine(ConfigDir, "Init.ini"))
@@ -305,7 +305,7 @@ Public Class ReportsATest
         X("keyup shift")
         Type(g, 7, 0, "30000")
         Answers.Enqueue(MsgBoxResult.No)
-        X("key ctrl+q")
+        X("key ctrl+q", Function() Messages.Count = 1)
         Assert.Contains("画面内は編集されていますが、破棄して終了しますか?", Messages)
         Ui(Sub() Assert.True(f.Visible))
     End Sub

@@ -93,8 +93,10 @@ Public Class SendTest
         Start(2525)
         Dim files = Reports(), before = Directory.GetFiles(Maildir)
         Dim f = Open(Of frmSendOVR_01)(Function(s) s.cmdMail)
+        Dim sentFrom = Now.AddSeconds(-1)
         Send(f.OpenFileDialog1, f.cmdAdd, f.cmdSend, files)
-        Assert.Contains("」に送信されました。", Messages.Last())
+        Dim told = Text.RegularExpressions.Regex.Match(Messages.Last(), "「(.+)」に送信されました。").Groups(1).Value
+        Assert.InRange(Date.ParseExact(told, "yyyy年MM月dd日HH時mm分ss秒", Nothing), sentFrom, Now)
         Dim msg = MimeKit.MimeMessage.Load(Directory.GetFiles(Maildir).Except(before).Single())
         Assert.Equal("sender@example.test", msg.From.Mailboxes.Single().Address)
         Assert.Equal("agency@example.test", msg.To.Mailboxes.Single().Address)

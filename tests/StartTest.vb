@@ -17,7 +17,7 @@ Public Class StartTest
 
     <Fact> Public Sub FirstStartWritesTheSettingsFileAndLeavesSendingOff()
         Reset()
-        File.Delete(GetIniPath())
+        Directory.Delete(ConfigDir, True)   ' a new home: no settings folder yet
         StartProgram()
         Dim ini = File.ReadAllText(GetIniPath())
         Assert.Contains("[USER]", ini)
@@ -28,23 +28,43 @@ Public Class StartTest
            End Sub)
     End Sub
 
+    ''' <summary>Real mouse and keyboard input (xdotool), then the program works until the condition holds (at most 10 s).</summary>
+    Private Shared Sub Input(ByVal Args As String, ByVal Until As Func(Of Boolean))
+        Process.Start("xdotool", Args).WaitForExit()
+        Dim limit = Now.AddSeconds(10), ok = False
+        Do
+            Pump(100)
+            Ui(Sub() ok = Until())
+        Loop Until ok OrElse Now > limit
+    End Sub
+
     <Fact> Public Sub DailySwitchAndWeeklyDateKeptToSaturdays()
         Reset()
         StartProgram()
+        Dim s As frmStart = Nothing, saturday As Date, arrow, year As String
         Ui(Sub()
-               Dim s = MyProject.Forms.frmStart
+               s = MyProject.Forms.frmStart
                s.Option2.PerformClick()
                Assert.True(s.Frame4_1.Enabled)
                Assert.False(s.Frame4_0.Enabled)
                s.Option1.PerformClick()
                Assert.True(s.DTWeek.Enabled)
-               Dim saturday = s.DTWeek.Value
+               Assert.Equal(Drawing.SystemColors.Window, s.cboR0.BackColor)
+               saturday = s.DTWeek.Value
                Assert.Equal(DayOfWeek.Saturday, saturday.DayOfWeek)
-               ' A picked Friday goes back to the Saturday, with the message.
-               s.DTWeek.Value = saturday.AddDays(-1)
-               GetType(DateTimePicker).GetMethod("OnCloseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(s.DTWeek, {EventArgs.Empty})
-               Assert.Equal(saturday, s.DTWeek.Value)
+               Dim p = s.DTWeek.PointToScreen(New Drawing.Point(s.DTWeek.Width - 8, s.DTWeek.Height \ 2))
+               arrow = "mousemove " & p.X & " " & p.Y & " click 1 sleep 0.5 "
+               p = s.DTWeek.PointToScreen(New Drawing.Point(12, s.DTWeek.Height \ 2))
+               year = "mousemove " & p.X & " " & p.Y & " click 1 "
            End Sub)
-        Assert.Equal({"週次は土曜日以外選択できません"}, Messages)
+        ' The calendar dropped down: a day back (Friday) is refused when it closes, a week on (Saturday) kept.
+        Input(arrow & "key Left sleep 0.3 " & year, Function() Messages.Count = 1 AndAlso Form.ActiveForm Is MyProject.Forms.frmMain)
+        Ui(Sub() Assert.Equal(saturday, s.DTWeek.Value))
+        Input(arrow & "key Down sleep 0.3 " & year, Function() s.DTWeek.Focused AndAlso s.DTWeek.Value = saturday.AddDays(7))
+        ' Keys: a year on (not a Saturday) is refused when the picker is left.
+        Input(year & "key Up sleep 0.3 key Tab", Function() Messages.Count = 2)
+        Pump()
+        Ui(Sub() Assert.Equal(saturday.AddDays(7), s.DTWeek.Value))
+        Assert.Equal({"週次は土曜日以外選択できません", "週次は土曜日以外選択できません"}, Messages)
     End Sub
 End Class

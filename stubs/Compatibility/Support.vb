@@ -14,7 +14,7 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
 
     Public Module Support
 
-        ''' <summary>VB6 Format: date tokens (YYYY, MM, DD, HH, NN, SS, GGG, E, W; M after H is minutes) or a number format.</summary>
+        ''' <summary>VB6 Format: date tokens (YYYY, MM, DD, HH, NN, SS, GGG, E, W; M after H is minutes, literals between them or not) or a number format.</summary>
         Public Function Format(ByVal Expression As Object, Optional ByVal Style As String = "") As String
             If Expression Is Nothing OrElse IsDBNull(Expression) Then Return ""
             If Style = "" Then Return CStr(Expression)
@@ -59,7 +59,7 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
                     Case Else
                         sb.Append(Style, i, n)
                 End Select
-                If c <> " "c Then lastHour = (c = "H"c)
+                If "YMDHNSWGE".IndexOf(c) >= 0 Then lastHour = (c = "H"c)
                 i += n
             End While
             Return sb.ToString()
