@@ -733,9 +733,10 @@ ErrorHandler_Renamed:
 
     ''' <summary>
     ''' Runs when an edit ends, once the typed value is in the cell (Mono raises CellValidated
-    ''' before that).
+    ''' before that), and when a cell is left (Mono reads the new row's cells as empty until
+    ''' after CellEndEdit).
     ''' </summary>
-    Private Sub GRDTSUMIDEN1_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDTSUMIDEN1.CellEndEdit
+    Private Sub GRDTSUMIDEN1_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDTSUMIDEN1.CellEndEdit, GRDTSUMIDEN1.CellLeave
         Dim GRD As System.Windows.Forms.DataGridView = sender
         GRD_ValidateEdit(e.RowIndex, e.ColumnIndex, GRD)
 

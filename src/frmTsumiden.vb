@@ -1068,7 +1068,8 @@ Err_:
         GRD_MouseDown(e.Button, row, col, dg)
     End Sub
 
-    Private Sub GRDTSUMIDEN1_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDTSUMIDEN1.CellEndEdit
+    ' Also when a cell is left: Mono reads the new row's cells as empty until after CellEndEdit.
+    Private Sub GRDTSUMIDEN1_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDTSUMIDEN1.CellEndEdit, GRDTSUMIDEN1.CellLeave
         Dim dg As DataGridView = sender
 
         GRD_ValidateEdit(e.RowIndex, e.ColumnIndex)

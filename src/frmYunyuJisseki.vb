@@ -973,7 +973,8 @@ GoodbyeErr:
 
     End Sub
 
-    Private Sub GRDYUNYU_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDYUNYU3.CellEndEdit, GRDYUNYU2.CellEndEdit, GRDYUNYU1.CellEndEdit
+    ' Also when a cell is left: Mono reads the new row's cells as empty until after CellEndEdit.
+    Private Sub GRDYUNYU_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDYUNYU3.CellEndEdit, GRDYUNYU2.CellEndEdit, GRDYUNYU1.CellEndEdit, GRDYUNYU3.CellLeave, GRDYUNYU2.CellLeave, GRDYUNYU1.CellLeave
         Call ValidateEdit(e.RowIndex, e.ColumnIndex, CType(sender, System.Windows.Forms.DataGridView))
     End Sub
 

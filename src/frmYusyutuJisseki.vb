@@ -950,7 +950,8 @@ JumpEnd:
         ' order.
         Call MouseDown_Renamed(e.Button, hit.RowIndex, hit.ColumnIndex, grd)
     End Sub
-    Private Sub GRDYUSYUTU_CellValidated(sender As Object, e As DataGridViewCellEventArgs) Handles GRDYUSYUTU1.CellEndEdit, GRDYUSYUTU2.CellEndEdit, GRDYUSYUTU3.CellEndEdit
+    ' Also when a cell is left: Mono reads the new row's cells as empty until after CellEndEdit.
+    Private Sub GRDYUSYUTU_CellValidated(sender As Object, e As DataGridViewCellEventArgs) Handles GRDYUSYUTU1.CellEndEdit, GRDYUSYUTU2.CellEndEdit, GRDYUSYUTU3.CellEndEdit, GRDYUSYUTU1.CellLeave, GRDYUSYUTU2.CellLeave, GRDYUSYUTU3.CellLeave
         Dim grd As DataGridView = DirectCast(sender, DataGridView)
         Call ValidateEdit(e.RowIndex, e.ColumnIndex, grd)
     End Sub

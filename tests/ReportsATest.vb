@@ -177,6 +177,12 @@ Public Class ReportsATest
         Dim f = Report()
         Dim g = Grid(f)
         Assert.Equal(1, g.Rows.Count)
+        Dim codeCol = If(r.NameCol = 0, 1, 6)
+        Click(g, CellPoint(g, codeCol, 0))   ' the code typed with real keys as the new row's first entry
+        X("type " & r.Line.Split(","c)(Array.IndexOf(r.Cols, codeCol)))
+        X("key Tab")
+        Settle(Function() Not String.IsNullOrEmpty(CStr(g(r.NameCol, 0).Value)))
+        Assert.False(String.IsNullOrEmpty(Cell(g, r.NameCol, 0)))
         TypeLine(g, r, r.Line, 0)
         Assert.False(String.IsNullOrEmpty(Cell(g, r.NameCol, 0)))
         Ui(Sub() CType(f.Controls.Find("Command1", True)(0), Button).PerformClick())
