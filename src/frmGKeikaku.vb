@@ -82,6 +82,8 @@ Friend Class frmGKeikaku
                 If Command1.Enabled Then '// [Ctrl] + [S]
                     CheckItem()
                     KeyCode = 0
+                    ' The key stops here: Mono's grid begins an edit on Ctrl+S, which on the new row adds a blank row.
+                    eventArgs.Handled = True
                 End If
 
             Case System.Windows.Forms.Keys.Q

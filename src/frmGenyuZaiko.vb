@@ -85,6 +85,8 @@ Friend Class frmGenyuZaiko
 						Call CheckItem()
 						
 						KeyCode = 0
+						' The key stops here: Mono's grid begins an edit on Ctrl+S, which on the new row adds a blank row.
+						eventArgs.Handled = True
 						
 					Case System.Windows.Forms.Keys.Q
 						Call Close()

@@ -108,6 +108,8 @@ Friend Class frmJisseki
 						If Command1.Enabled = True Then
 							Call CheckItem()
 							KeyCode = 0
+							' The key stops here: Mono's grid begins an edit on Ctrl+S, which on the new row adds a blank row.
+							eventArgs.Handled = True
 						End If
 					Case System.Windows.Forms.Keys.Q
 						Me.Close()

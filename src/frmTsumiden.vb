@@ -109,6 +109,8 @@ Partial Friend Class frmTsumiden
                     If Command1.Enabled = True Then
                         CheckItem()
                         KeyCode = 0
+                        ' The key stops here: Mono's grid begins an edit on Ctrl+S, which on the new row adds a blank row.
+                        eventArgs.Handled = True
                     End If
                 ElseIf KeyCode = System.Windows.Forms.Keys.Q Then
                     Me.Close()

@@ -74,6 +74,8 @@ Friend Class frmYusyutuJisseki
                 If Command1.Enabled = False Then Exit Sub
                 Call CheckItem()
                 KeyCode = 0
+                ' The key stops here: Mono's grid begins an edit on Ctrl+S, which on the new row adds a blank row.
+                eventArgs.Handled = True
             Case System.Windows.Forms.Keys.Q
                 Call Me.Close()
         End Select

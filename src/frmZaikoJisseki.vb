@@ -107,6 +107,8 @@ Friend Class frmZaikoJisseki
                     If Not Command1.Enabled Then Exit Sub
                     CheckItem()
                     KeyCode = 0
+                    ' The key stops here: Mono's grid begins an edit on Ctrl+S, which on the new row adds a blank row.
+                    eventArgs.Handled = True
                 Case System.Windows.Forms.Keys.Q
                     Me.Close()
             End Select

@@ -209,7 +209,7 @@ Public Class ReportsATest
         Assert.Contains("2025/03/08", ComboDates(r))
     End Sub
 
-    ''' <summary>J7 (Ctrl+S) on a report with a wrong code and a wrong quantity: cells coloured, findings in the error list (a click selects the cell), No to saving keeps the file as it was. For 311/312 the findings used to end in 「ヘッダ部が破損」.</summary>
+    ''' <summary>J7 (Ctrl+S, the cursor on the new row) on a report with a wrong code and a wrong quantity: cells coloured, findings in the error list (a click selects the cell), No to saving keeps the file as it was, Yes saves it with no blank row. For 311/312 the findings used to end in 「ヘッダ部が破損」.</summary>
     <Theory, InlineData("301", 1), InlineData("311", 1), InlineData("32", 6), InlineData("33", 6)>
     Public Sub CheckShowsFindingsAndSavesNothingOnNo(key As String, codeCol As Integer)
         Dim r = Rows(key)
@@ -222,7 +222,7 @@ Public Class ReportsATest
         Dim g = Grid(Report())
         Answers.Enqueue(MsgBoxResult.Yes)   ' 画面内の情報は修正されていません 更新しますか?
         Answers.Enqueue(MsgBoxResult.No)    ' エラーが存在しますが保存しますか？
-        Click(g, CellPoint(g, qtyCol, 0))
+        Click(g, CellPoint(g, qtyCol, 1))   ' the cursor on the new row
         X("key ctrl+s")
         Settle(Function() MyProject.Forms.frmMain.GRDERR.Rows.Count > 0)
         Assert.Contains("エラーが存在しますが保存しますか？", Messages)
@@ -241,6 +241,12 @@ Public Class ReportsATest
         Click(e, CellPoint(e, 4, 0))
         Ui(Sub() Assert.Equal(want, g.CurrentCellAddress))
         Assert.Equal({Header(r, Day1), bad}, File.ReadAllLines(ReportFile(r, Day1)))
+        Answers.Enqueue(MsgBoxResult.Yes)
+        Answers.Enqueue(MsgBoxResult.Yes)
+        Click(g, CellPoint(g, qtyCol, 0))
+        X("key ctrl+s")
+        Settle(Function() Messages.Contains("エラーが存在しますが更新されました"))
+        Assert.Equal({Header(r, Day1), bad}, File.ReadAllLines(ReportFile(r, Day1)))   ' saved with no blank row
     End Sub
 
     ''' <summary>J6: right-click on a code cell → code list, the pick and its name land; right-click on a date cell → calendar, the pick lands; Delete asks, then removes the row.</summary>
