@@ -246,6 +246,7 @@ Public Class ReportsATest
         Click(g, CellPoint(g, qtyCol, 0))
         X("key ctrl+s")
         Settle(Function() Messages.Contains("エラーが存在しますが更新されました"))
+        Assert.Contains("エラーが存在しますが更新されました", Messages)
         Assert.Equal({Header(r, Day1), bad}, File.ReadAllLines(ReportFile(r, Day1)))   ' saved with no blank row
     End Sub
 
