@@ -109,6 +109,8 @@ Partial Friend Class frmTsumiden
                     If Command1.Enabled = True Then
                         CheckItem()
                         KeyCode = 0
+                        ' The key stops here: Mono's grid begins an edit on Ctrl+S, which on the new row adds a blank row.
+                        eventArgs.Handled = True
                     End If
                 ElseIf KeyCode = System.Windows.Forms.Keys.Q Then
                     Me.Close()
@@ -1068,7 +1070,8 @@ Err_:
         GRD_MouseDown(e.Button, row, col, dg)
     End Sub
 
-    Private Sub GRDTSUMIDEN1_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDTSUMIDEN1.CellEndEdit
+    ' Also when a cell is left: Mono reads the new row's cells as empty until after CellEndEdit.
+    Private Sub GRDTSUMIDEN1_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDTSUMIDEN1.CellEndEdit, GRDTSUMIDEN1.CellLeave
         Dim dg As DataGridView = sender
 
         GRD_ValidateEdit(e.RowIndex, e.ColumnIndex)

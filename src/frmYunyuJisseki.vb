@@ -81,6 +81,8 @@ Friend Class frmYunyuJisseki
                     If Command1.Enabled = False Then Exit Sub
                     Call CheckItem()
                     KeyCode = 0
+                    ' The key stops here: Mono's grid begins an edit on Ctrl+S, which on the new row adds a blank row.
+                    eventArgs.Handled = True
                 Case System.Windows.Forms.Keys.Q
                     Me.Close()
             End Select
@@ -973,7 +975,8 @@ GoodbyeErr:
 
     End Sub
 
-    Private Sub GRDYUNYU_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDYUNYU3.CellEndEdit, GRDYUNYU2.CellEndEdit, GRDYUNYU1.CellEndEdit
+    ' Also when a cell is left: Mono reads the new row's cells as empty until after CellEndEdit.
+    Private Sub GRDYUNYU_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GRDYUNYU3.CellEndEdit, GRDYUNYU2.CellEndEdit, GRDYUNYU1.CellEndEdit, GRDYUNYU3.CellLeave, GRDYUNYU2.CellLeave, GRDYUNYU1.CellLeave
         Call ValidateEdit(e.RowIndex, e.ColumnIndex, CType(sender, System.Windows.Forms.DataGridView))
     End Sub
 

@@ -74,6 +74,8 @@ Friend Class frmYusyutuJisseki
                 If Command1.Enabled = False Then Exit Sub
                 Call CheckItem()
                 KeyCode = 0
+                ' The key stops here: Mono's grid begins an edit on Ctrl+S, which on the new row adds a blank row.
+                eventArgs.Handled = True
             Case System.Windows.Forms.Keys.Q
                 Call Me.Close()
         End Select
@@ -950,7 +952,8 @@ JumpEnd:
         ' order.
         Call MouseDown_Renamed(e.Button, hit.RowIndex, hit.ColumnIndex, grd)
     End Sub
-    Private Sub GRDYUSYUTU_CellValidated(sender As Object, e As DataGridViewCellEventArgs) Handles GRDYUSYUTU1.CellEndEdit, GRDYUSYUTU2.CellEndEdit, GRDYUSYUTU3.CellEndEdit
+    ' Also when a cell is left: Mono reads the new row's cells as empty until after CellEndEdit.
+    Private Sub GRDYUSYUTU_CellValidated(sender As Object, e As DataGridViewCellEventArgs) Handles GRDYUSYUTU1.CellEndEdit, GRDYUSYUTU2.CellEndEdit, GRDYUSYUTU3.CellEndEdit, GRDYUSYUTU1.CellLeave, GRDYUSYUTU2.CellLeave, GRDYUSYUTU3.CellLeave
         Dim grd As DataGridView = DirectCast(sender, DataGridView)
         Call ValidateEdit(e.RowIndex, e.ColumnIndex, grd)
     End Sub
