@@ -62,9 +62,9 @@ Public Class ReportsATest
     End Sub
 
     ''' <summary>A real mouse click at a point of a control (button 1 left, 3 right).</summary>
-    Private Shared Sub Click(c As Control, pt As Point, Optional button As Integer = 1)
+    Private Shared Sub Click(c As Control, pt As Point, Optional button As Integer = 1, Optional cond As Func(Of Boolean) = Nothing)
         Ui(Sub() pt = c.PointToScreen(pt))
-        X("mousemove " & pt.X & " " & pt.Y & " click " & button)
+        X("mousemove " & pt.X & " " & pt.Y & " click " & button, cond)
     End Sub
 
     Private Shared Function CellPoint(g As DataGridView, col As Integer, row As Integer) As Point
@@ -238,7 +238,7 @@ Public Class ReportsATest
            End Sub)
         Assert.True(2 = found.Length, String.Join("|", Messages))
         Dim want = New Point(If(found(0).Contains("量が"), qtyCol, codeCol), 0)
-        Click(e, CellPoint(e, 4, 0))
+        Click(e, CellPoint(e, 4, 0), 1, Function() g.CurrentCellAddress = want)
         Ui(Sub() Assert.Equal(want, g.CurrentCellAddress))
         Assert.Equal({Header(r, Day1), bad}, File.ReadAllLines(ReportFile(r, Day1)))
         Answers.Enqueue(MsgBoxResult.Yes)

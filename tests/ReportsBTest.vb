@@ -60,27 +60,31 @@ Public Class ReportsBTest
         Pump(500)
     End Sub
 
-    ''' <summary>Runs xdotool (mouse and keyboard on the X display) and lets the program react.</summary>
-    Private Shared Sub X(args As String, Optional waitMs As Integer = 300)
+    ''' <summary>Runs xdotool (mouse and keyboard on the X display) and lets the program react, until the condition holds (at most 10 s).</summary>
+    Private Shared Sub X(args As String, Optional waitMs As Integer = 300, Optional until As Func(Of Boolean) = Nothing)
         Process.Start("xdotool", args).WaitForExit()
-        Thread.Sleep(waitMs) ' not Pump: a message box opened by the input must be able to close
-        Pump(100)
+        Dim limit = Now.AddSeconds(10), ok = False
+        Do
+            Thread.Sleep(waitMs) ' not Pump: a message box opened by the input must be able to close
+            Pump(100)
+            Ui(Sub() ok = until Is Nothing OrElse until())
+        Loop Until ok OrElse Now > limit
     End Sub
 
-    Private Shared Sub ClickCell(g As DataGridView, col As Integer, r As Integer, Optional button As Integer = 1)
+    Private Shared Sub ClickCell(g As DataGridView, col As Integer, r As Integer, Optional button As Integer = 1, Optional until As Func(Of Boolean) = Nothing)
         Dim pt As Drawing.Point
         Ui(Sub()
                Dim rc = g.GetCellDisplayRectangle(col, r, False)
                pt = g.PointToScreen(New Drawing.Point(rc.X + 5, rc.Y + 5))
            End Sub)
-        X("mousemove " & pt.X & " " & pt.Y & " click " & button)
+        X("mousemove " & pt.X & " " & pt.Y & " click " & button, 300, until)
     End Sub
 
     ''' <summary>Clicks a cell, types the text and leaves the cell with Tab.</summary>
     Private Shared Sub TypeIn(g As DataGridView, col As Integer, r As Integer, text As String)
         ClickCell(g, col, r)
         X("type " & text, 100)
-        X("key Tab")
+        X("key Tab", 300, Function() g.CurrentCellAddress <> New Drawing.Point(col, r))
     End Sub
 
     ''' <summary>Right-clicks a cell and clicks the entry of the code in the code list that opens.</summary>
@@ -99,7 +103,7 @@ Public Class ReportsBTest
                Dim rc = list.GetItemRectangle(list.Items.Cast(Of Object).ToList().FindIndex(Function(o) CStr(o).StartsWith(code & vbTab)))
                pt = list.PointToScreen(New Drawing.Point(rc.X + 5, rc.Y + rc.Height \ 2))
            End Sub)
-        X("mousemove " & pt.X & " " & pt.Y & " click 1")
+        X("mousemove " & pt.X & " " & pt.Y & " click 1", 300, Function() list.IsDisposed OrElse Not list.Visible)
     End Sub
 
     ''' <summary>新規 → typed row → 更新 saves the file → the combo lists it → 更新 reopens it → ｾﾞﾛ報告.</summary>
@@ -120,7 +124,7 @@ Public Class ReportsBTest
         Assert.Equal(tot(1), Cell(g, CInt(tat(0)), If(tat.Length > 1, CInt(tat(1)), 0)))
 
         ClickCell(g, 0, 0) ' a cell that is not current, so no edit starts
-        X("key ctrl+s", 1500)
+        X("key ctrl+s", 300, Function() Messages.Count > 0 AndAlso Not f.Visible)
         Assert.Equal({"正常に更新されました"}, Messages)
         Dim saved = File.ReadAllLines(Path.Combine(DataDir, "KI20250301101-" & tag & ".csv"))
         Assert.StartsWith(kind & ",2025,03,01,101,山田,需給部,03-0000-0000,", saved(0))
@@ -167,7 +171,7 @@ Public Class ReportsBTest
         Answers.Enqueue(MsgBoxResult.No)
         Dim btn As Drawing.Point
         Ui(Sub() btn = CObj(f).Command1.PointToScreen(New Drawing.Point(10, 10)))
-        X("mousemove " & btn.X & " " & btn.Y & " click 1", 1500)
+        X("mousemove " & btn.X & " " & btn.Y & " click 1", 300, Function() Messages.Count >= 2)
         Assert.Equal({"エラーが存在しますが保存しますか？", "エラーがあります" & vbCrLf & "エラー項目を修正してください"}, Messages)
         Assert.Empty(Directory.GetFiles(DataDir))
 
@@ -178,13 +182,13 @@ Public Class ReportsBTest
                Assert.Equal(ERRBKCOLOR, g(qc, qr).Style.BackColor)
                Assert.Equal({"事業所コードが不正です", qtyMsg}, Enumerable.Range(0, errs.RowCount).Select(Function(i) CStr(errs(4, i).Value)))
            End Sub)
-        ClickCell(errs, 4, 1)
+        ClickCell(errs, 4, 1, 1, Function() g.CurrentCellAddress = New Drawing.Point(qc, qr))
         Ui(Sub() Assert.Equal(New Drawing.Point(qc, qr), New Drawing.Point(g.CurrentCell.ColumnIndex, g.CurrentCell.RowIndex)))
 
         Messages.Clear()
         Answers.Enqueue(MsgBoxResult.Yes)
         ClickCell(g, 0, 0) ' a cell that is not current, so no edit starts
-        X("key ctrl+q", 1000)
+        X("key ctrl+q", 300, Function() Messages.Count > 0 AndAlso ReportForm() Is Nothing)
         Assert.Equal({"画面内は編集されていますが、破棄して終了しますか?"}, Messages)
         Ui(Sub()
                Assert.Null(ReportForm())
@@ -207,7 +211,7 @@ Public Class ReportsBTest
 
         ClickCell(g, 2, 0)
         Answers.Enqueue(MsgBoxResult.Yes)
-        X("key Delete", 1000)
+        X("key Delete", 300, Function() Messages.Count > 0 AndAlso g(1, 1).Value Is Nothing)
         Assert.Equal({"現在選択されている行を削除しますか?"}, Messages)
         Assert.Equal({"101011", Nothing}, {Cell(g, 1, 0), Cell(g, 1, 1)})
     End Sub
