@@ -165,15 +165,14 @@ Partial Module modMain
     End Function
 
     Public Function GetIniPath() As String
-        ' Per-user roaming application data folder, not the program folder. Made when missing:
-        ' Mono names ~/.config whether or not it exists.
-        Dim sIniPath As String = System.IO.Directory.CreateDirectory(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData)).FullName + "\FENRERA.ini"
+        ' Per-user roaming application data folder, not the program folder.
+        Dim sIniPath As String = GetTempPath() + "\FENRERA.ini"
         Return sIniPath
     End Function
 
     Public Function GetTempPath() As String
-        ' Returns the application data folder itself, not the system temporary folder (made when
-        ' missing, as in GetIniPath).
+        ' Returns the application data folder itself, not the system temporary folder. Made when
+        ' missing: Mono names ~/.config whether or not it exists.
         Dim sTempPath As String = System.IO.Directory.CreateDirectory(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData)).FullName
         Return sTempPath
     End Function

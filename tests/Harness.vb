@@ -101,6 +101,17 @@ Friend Module Harness
         Next
     End Sub
 
+    ''' <summary>Runs xdotool (real mouse and keyboard on the X display) and lets the program react, until the condition (read on the UI thread) holds, at most 10 s.</summary>
+    Public Sub X(ByVal Args As String, Optional ByVal WaitMs As Integer = 300, Optional ByVal Until As Func(Of Boolean) = Nothing)
+        Process.Start("xdotool", Args).WaitForExit()
+        Dim limit = Now.AddSeconds(10), ok = False
+        Do
+            Thread.Sleep(WaitMs) ' not Pump: a message box opened by the input must be able to close
+            Pump(100)
+            Ui(Sub() ok = Until Is Nothing OrElse Until())
+        Loop Until ok OrElse Now > limit
+    End Sub
+
     ''' <summary>The value of a grid cell, read on the UI thread.</summary>
     Public Function Cell(ByVal Grid As DataGridView, ByVal Col As Integer, ByVal Row As Integer) As String
         Dim v As String = Nothing

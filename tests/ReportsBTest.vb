@@ -1,4 +1,3 @@
-Imports System.Threading
 Imports prjEdit.My
 
 ''' <summary>
@@ -58,17 +57,6 @@ Public Class ReportsBTest
                Row(type).EditBtn.PerformClick()
            End Sub)
         Pump(500)
-    End Sub
-
-    ''' <summary>Runs xdotool (mouse and keyboard on the X display) and lets the program react, until the condition holds (at most 10 s).</summary>
-    Private Shared Sub X(args As String, Optional waitMs As Integer = 300, Optional until As Func(Of Boolean) = Nothing)
-        Process.Start("xdotool", args).WaitForExit()
-        Dim limit = Now.AddSeconds(10), ok = False
-        Do
-            Thread.Sleep(waitMs) ' not Pump: a message box opened by the input must be able to close
-            Pump(100)
-            Ui(Sub() ok = until Is Nothing OrElse until())
-        Loop Until ok OrElse Now > limit
     End Sub
 
     Private Shared Sub ClickCell(g As DataGridView, col As Integer, r As Integer, Optional button As Integer = 1, Optional until As Func(Of Boolean) = Nothing)

@@ -28,16 +28,6 @@ Public Class StartTest
            End Sub)
     End Sub
 
-    ''' <summary>Real mouse and keyboard input (xdotool), then the program works until the condition holds (at most 10 s).</summary>
-    Private Shared Sub Input(ByVal Args As String, ByVal Until As Func(Of Boolean))
-        Process.Start("xdotool", Args).WaitForExit()
-        Dim limit = Now.AddSeconds(10), ok = False
-        Do
-            Pump(100)
-            Ui(Sub() ok = Until())
-        Loop Until ok OrElse Now > limit
-    End Sub
-
     <Fact> Public Sub DailySwitchAndWeeklyDateKeptToSaturdays()
         Reset()
         StartProgram()
@@ -58,11 +48,11 @@ Public Class StartTest
                year = "mousemove " & p.X & " " & p.Y & " click 1 "
            End Sub)
         ' The calendar dropped down: a day back (Friday) is refused when it closes, a week on (Saturday) kept.
-        Input(arrow & "key Left sleep 0.3 " & year, Function() Messages.Count = 1 AndAlso Form.ActiveForm Is MyProject.Forms.frmMain)
+        X(arrow & "key Left sleep 0.3 " & year, 300, Function() Messages.Count = 1 AndAlso Form.ActiveForm Is MyProject.Forms.frmMain)
         Ui(Sub() Assert.Equal(saturday, s.DTWeek.Value))
-        Input(arrow & "key Down sleep 0.3 " & year, Function() s.DTWeek.Focused AndAlso s.DTWeek.Value = saturday.AddDays(7))
+        X(arrow & "key Down sleep 0.3 " & year, 300, Function() s.DTWeek.Focused AndAlso s.DTWeek.Value = saturday.AddDays(7))
         ' Keys: a year on (not a Saturday) is refused when the picker is left.
-        Input(year & "key Up sleep 0.3 key Tab", Function() Messages.Count = 2)
+        X(year & "key Up sleep 0.3 key Tab", 300, Function() Messages.Count = 2)
         Pump()
         Ui(Sub() Assert.Equal(saturday.AddDays(7), s.DTWeek.Value))
         Assert.Equal({"週次は土曜日以外選択できません", "週次は土曜日以外選択できません"}, Messages)
