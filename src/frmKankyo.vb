@@ -14,6 +14,11 @@ Friend Class frmKankyo
 		'　処理概要　：ファイル格納フォルダ及びデータ保持期間をFENRERA.iniに書き込み、再読込する
 		'------------------------------------------------------------------------
 		Dim cIni As New clsIniFile
+		' Mono keeps the box's "text set by the program" mark when it sets a text unchanged (a 0 on
+		' a first start, a number once checked), and the next number typed over it never reaches
+		' Value. The shown number, set again after a blank, is read into Value (Windows: no change).
+		Dim strHoji As String = numHoji.Text
+		numHoji.Text = "" : numHoji.Text = strHoji
 		With cIni
 			.Path = GetIniPath()
 			.Section = "FENRERA"

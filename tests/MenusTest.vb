@@ -126,28 +126,33 @@ Public Class MenusTest
 
     <Fact> Public Sub KankyoWritesIniAndIsInForceOnTheStartScreen()
         Reset()
+        Dim ini = Path.Combine(ConfigDir, "FENRERA.ini")
+        File.WriteAllText(ini, File.ReadAllText(ini).Replace("Hoji=3", "Hoji="))   ' as on a first start
         Dim hojo = OpenHojo()
         Dim newData = Path.Combine(Root, "data2")
         Directory.CreateDirectory(newData)
         File.WriteAllText(Path.Combine(newData, "KI20250301" & Kigyo & "-w05.csv"), Header34)
+        Dim k As frmKankyo = Nothing, box, ok As Drawing.Point
         Ui(Sub()
                hojo.cmdKankyo.PerformClick()
-               Dim k = MyProject.Forms.frmKankyo
+               k = MyProject.Forms.frmKankyo
                Assert.Same(k, MyProject.Forms.frmMain.ActiveMdiChild)
                Assert.Equal(DataDir, k.txtDataPath.Text)
                k.txtDataPath.Text = newData
-               k.numHoji.Value = 6
-               k.cmdOK.PerformClick()
+               box = k.numHoji.PointToScreen(New Drawing.Point(10, k.numHoji.Height \ 2))
+               ok = k.cmdOK.PointToScreen(New Drawing.Point(10, 10))
            End Sub)
         Pump()
+        ' The number typed over the selection with real keys is the one saved.
+        X("mousemove " & box.X & " " & box.Y & " click 1 sleep 0.3 key ctrl+a sleep 0.3 key 6 sleep 0.3 mousemove " & ok.X & " " & ok.Y & " click 1", 300,
+          Function() k.IsDisposed)
         Ui(Sub()
                Assert.Same(hojo, MyProject.Forms.frmMain.ActiveMdiChild)
                hojo.cmdQuit.PerformClick()
            End Sub)
         Pump()
-        Dim ini = File.ReadAllText(Path.Combine(ConfigDir, "FENRERA.ini"))
-        Assert.Contains("DataPath=" & newData, ini)
-        Assert.Contains("Hoji=6", ini)
+        Assert.Contains("DataPath=" & newData, File.ReadAllText(ini))
+        Assert.Contains("Hoji=6", File.ReadAllText(ini))
         Ui(Sub()
                Assert.Equal("6", gHoji)
                Assert.Equal(newData, MyProject.Forms.frmStart.lblData.Text)
