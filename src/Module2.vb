@@ -195,8 +195,8 @@ Module Module2
         For i = 0 To m_iGroups - 1
         Next
         'Show the relevant number of columns
-        For i = m_iGroups To fg.Columns.Count - 1
-            fg.Columns(i).Visible = False
+        For i = 0 To fg.Columns.Count - 1
+            fg.Columns(i).Visible = (i < m_iGroups)
         Next
         If m_iGroups > 0 Then
             For i = 0 To m_iGroups - 1
@@ -767,7 +767,7 @@ ErrTrap:
                 For i = 0 To UBound(gLine)
                     tmp = Split(gLine(i), ",")
                     If key <> tmp(0) Then
-                        If linecnt >= 80 Then
+                        If linecnt > 80 Then
                             ReDim Preserve fErr(cnt)
                             fErr(cnt) = head & CStr(80) & ",5,0,登録できる件数は80件までです,"
                             cnt = cnt + 1
@@ -888,7 +888,7 @@ ErrTrap:
                     ' Same grouping as the 35 layouts: the duplicate set and line count restart
                     ' whenever field 0 changes.
                     If key <> tmp(0) Then
-                        If linecnt >= 80 Then
+                        If linecnt > 80 Then
                             ReDim Preserve fErr(cnt)
                             fErr(cnt) = head & CStr(80) & ",5,0,登録できる件数は80件までです,"
                             cnt = cnt + 1
@@ -1341,6 +1341,7 @@ errLabel:
         Dim i As Integer
         ' No header line is skipped, so every line becomes a row. A line with fewer fields than
         ' this master reads raises out of this Sub.
+        Try
         While EOF(m_nFF) = False
             str = LineInput(m_nFF)
             cod = Split(str, ",")
@@ -1400,7 +1401,9 @@ errLabel:
             End Select
             i = i + 1
         End While
-        FileClose(m_nFF)
+        Finally
+            FileClose(m_nFF)
+        End Try
 
         Select Case UCase(m)
             Case "TANKER"
@@ -1506,6 +1509,7 @@ errLabel:
 
         cntHanyo = i
 errLabel:
+        FileClose(m_nFF)
     End Sub
 
     'EXCELファイルを開く
@@ -1640,6 +1644,7 @@ errLabel:
         Dim strFile As String
         strFile = gMasterPath & "\企業事業所.csv"
         FileOpen(M_ff, strFile, OpenMode.Input)
+        Try
         While EOF(M_ff) = False
             buf = LineInput(M_ff)
             tmp = Split(buf, ",")
@@ -1647,8 +1652,9 @@ errLabel:
                 ChkKigyoJigyoshoCD = True
             End If
         End While
-
-        FileClose(M_ff)
+        Finally
+            FileClose(M_ff)
+        End Try
     End Function
 
 End Module
