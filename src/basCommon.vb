@@ -221,7 +221,7 @@ PassPT:
         '***************************************************************************************
 
         '    対象フォルダの存在チェック/*
-        If VB6.Format(Dir(sPathName, FileAttribute.Directory)) <> "" Then
+        If VB6.Format(Dir(sPathName, FileAttribute.Directory)) <> "" AndAlso (GetAttr(sPathName) And FileAttribute.Directory) = FileAttribute.Directory Then
             '    対象がフォルダの場合、フォルダ配下のファイル・ディレクトリを削除（再起）/*
             strFolder = sPathName & "\"
             ' Dir keeps one enumeration for the whole process, and the recursive call below starts
@@ -252,10 +252,11 @@ PassPT:
                         nowPath = strPath(i)
                         ' A failing subfolder stops the whole delete with False. Entries already
                         ' removed stay removed.
-                        If Not FncDeleteFolder(nowPath) Then
+                        If Not FncDeleteFolder(nowPath, strErrMsg) Then
                             Exit Function
                         End If
                     Else
+                        SetAttr(strPath(i), FileAttribute.Normal)
                         System.IO.File.Delete(strPath(i))
                     End If
                 Next i
@@ -321,6 +322,7 @@ Err_Renamed:
         ' A zero item list means the dialog was cancelled.
         If idList Then
             Call SHGetPathFromIDList(idList, wTemp)
+            Call CoTaskMemFree(idList)
             ' The text keeps its trailing Chr(0) padding up to 256 characters, so callers must
             ' trim it before use.
             FncFolderDlg = wTemp
@@ -381,7 +383,9 @@ Err_Renamed:
         ' A byteCount larger than the byte length returns the whole string unchanged. For example,
         ' LeftB("aあb", 3) gives "aあ".
         If byteCount <= sjBytes.Length Then
-            Return sjis.GetString(sjBytes, 0, byteCount)
+            Dim chars(byteCount) As Char
+            Dim charCount As Integer = sjis.GetDecoder().GetChars(sjBytes, 0, byteCount, chars, 0, False)
+            Return New String(chars, 0, charCount)
         Else
             Return str
         End If
