@@ -50,8 +50,8 @@ Module basSendOVR_01
     Public fInProcess As Boolean
     Private Declare Function GetFileVersionInfo Lib "Version.dll" Alias "GetFileVersionInfoA" (ByVal lptstrFilename As String, ByVal dwHandle As Integer, ByVal dwLen As Integer, ByRef lpData As Byte()) As Integer
     Private Declare Function GetFileVersionInfoSize Lib "Version.dll" Alias "GetFileVersionInfoSizeA" (ByVal lptstrFilename As String, ByRef lpdwHandle As Integer) As Integer
-    Private Declare Function VerQueryValue Lib "Version.dll" Alias "VerQueryValueA" (ByRef pBlock As Byte(), ByVal lpSubBlock As String, ByRef lplpBuffer As Object, ByRef puLen As Integer) As Integer
-    Private Declare Sub MoveMemory Lib "kernel32" Alias "RtlMoveMemory" (ByRef Dest As Object, ByVal Source As Integer, ByVal length As Integer)
+    Private Declare Function VerQueryValue Lib "Version.dll" Alias "VerQueryValueA" (ByRef pBlock As Byte(), ByVal lpSubBlock As String, ByRef lplpBuffer As Integer, ByRef puLen As Integer) As Integer
+    Private Declare Sub MoveMemory Lib "kernel32" Alias "RtlMoveMemory" (ByRef Dest As VS_FIXEDFILEINFO, ByVal Source As Integer, ByVal length As Integer)
     Public Declare Function SearchPath Lib "kernel32" Alias "SearchPathA" (ByVal lpPath As String, ByVal lpFileName As String, ByVal lpExtension As String, ByVal nBufferLength As Integer, ByVal lpBuffer As String, ByVal lpFilePart As String) As Integer
     ''' <summary>
     ''' Matches the native fixed file info block byte for byte, 52 bytes in all, because MoveMemory
@@ -141,7 +141,7 @@ Module basSendOVR_01
             ErrMsg = ErrMsg & FVer_Now(2) & "."
             ErrMsg = ErrMsg & FVer_Now(3)
             ErrMsg = ErrMsg & "です。" & vbCrLf
-            ErrMsg = "ADVAPI32.DLLのﾊﾞｰｼﾞｮﾝが" & FVer_New(0) & "."
+            ErrMsg = ErrMsg & "ADVAPI32.DLLのﾊﾞｰｼﾞｮﾝが" & FVer_New(0) & "."
             ErrMsg = ErrMsg & FVer_New(1) & "."
             ErrMsg = ErrMsg & FVer_New(2) & "."
             ErrMsg = ErrMsg & FVer_New(3)
@@ -154,7 +154,7 @@ Module basSendOVR_01
 
         '***< ERROR 処理 > *********************************************************************
 Err_Renamed:
-        Err.Number = Err.Description
+        ErrMsg = Err.Description
         Exit Function
 
     End Function
