@@ -34,6 +34,8 @@ Friend Class cCommonDlg
     Private Declare Function GlobalAlloc Lib "kernel32" (ByVal wFlags As Integer, ByVal dwBytes As Integer) As Integer
     Private Declare Function GlobalLock Lib "kernel32" (ByVal hMem As Integer) As Integer
     Private Declare Sub MoveMemory Lib "kernel32" Alias "RtlMoveMemory" (ByRef Destination As Object, ByRef Source As Object, ByVal Length As Integer)
+    Private Declare Sub MoveMemory Lib "kernel32" Alias "RtlMoveMemory" (ByVal Destination As Integer, ByRef Source As tagLOGFONT, ByVal Length As Integer)
+    Private Declare Sub MoveMemory Lib "kernel32" Alias "RtlMoveMemory" (ByRef Destination As tagLOGFONT, ByVal Source As Integer, ByVal Length As Integer)
     Private Declare Function GlobalUnlock Lib "kernel32" (ByVal hMem As Integer) As Integer
     Private Declare Function GlobalFree Lib "kernel32" (ByVal hMem As Integer) As Integer
     Private Declare Function CommDlgExtendedError Lib "comdlg32.dll" () As Integer
@@ -892,6 +894,7 @@ Friend Class cCommonDlg
             ' this raise CancelButton and clear FileName; otherwise both keep their earlier
             ' values.
             Case 0 'ユーザがキャンセルしたとき
+                mlngErrNumber = CommDlgExtendedError()
                 '擬似ボタン[キャンセル]押下フラグをON
                 If mblnCancelErr Then
                     mblnCancelButton = True
@@ -899,6 +902,7 @@ Friend Class cCommonDlg
                 End If
                 Exit Sub
             Case 1 '選択実行時
+                mblnCancelButton = False
                 mstrFileName = sOFN.lpstrFile
                 ' The result is cut at the first double null. Names separated by single nulls, as
                 ' a multiple selection returns them, therefore stay together in one string.
@@ -948,8 +952,9 @@ ShowOpenCancel:
         Dim lpChosenColor As Integer
         Dim X As Short
         Dim blnCustColor As Integer
+        Dim hCustColor As System.Runtime.InteropServices.GCHandle
 
-        If UBound(lngCustColor) < 1 Then
+        If lngCustColor Is Nothing OrElse UBound(lngCustColor) < 1 Then
             ' Sixteen slots, indexes 0 to 15, are what the colour dialog shows as custom colours.
             ' Each starts white, which ToOle gives as &HFFFFFF.
             ReDim Me.lngCustColor(15)
@@ -973,7 +978,8 @@ ShowOpenCancel:
             'cc holds values to send to Windows and to receive
             '  returned data from Windows.
             .flags = CC_SOLIDCOLOR Or CC_FULLOPEN Or CC_RGBINIT
-            .lpCustColors = Me.lngCustColor(0)
+            hCustColor = System.Runtime.InteropServices.GCHandle.Alloc(Me.lngCustColor, System.Runtime.InteropServices.GCHandleType.Pinned)
+            .lpCustColors = hCustColor.AddrOfPinnedObject().ToInt32()
             .lCustData = 0
             .lpfnHook = 0
             .lpTemplateName = 0
@@ -983,6 +989,7 @@ ShowOpenCancel:
         ' two apart, being 0 only for a plain cancel. Color is overwritten from rgbResult in both
         ' cases.
         mlngApiReturn = ChooseColor(sCC)
+        hCustColor.Free()
 
         ' if ChooseColor returns a 0, check the error
         If mlngApiReturn = 0 Then
@@ -999,7 +1006,7 @@ ShowOpenCancel:
         mlngColor = sCC.rgbResult
 
         ' Return the custom colors to array.
-        ShowColor = sCC.lpCustColors ' Communicate back to the user.
+        ShowColor = Me.lngCustColor(0) ' Communicate back to the user.
     End Function
     '-----------------------------------------
     '       フォント表示(ShowFont)メソッドの処理
@@ -1033,14 +1040,17 @@ ShowOpenCancel:
 
         ' cStrFontName is the fontname you want to display
         ' with a null char at the end.
-        sLF.lffacename = mstrFontName & vbNullChar
+        sLF.lffacename = Left(mstrFontName & New String(vbNullChar, LF_FACESIZE), LF_FACESIZE - 1) & vbNullChar
         ' The font size is negative and is not in points.
 
         ' Convert from point to font height.
-        sLF.lfHeight = mintFontSize / (72 / GetDeviceCaps(mobjForm.Handle.ToInt32(), LOGPIXELSY))
+        Dim gr As System.Drawing.Graphics = mobjForm.CreateGraphics()
+        lngLogPixelsYPerInch = gr.DpiY
+        gr.Dispose()
+        sLF.lfHeight = mintFontSize / (72 / lngLogPixelsYPerInch)
 
         '  allocate memory for data exchange  and check for a valid
-        hMem = GlobalAlloc(GHND, Len(sLF))
+        hMem = GlobalAlloc(GMEM_MOVEABLE Or GMEM_ZEROINIT, System.Runtime.InteropServices.Marshal.SizeOf(sLF))
         ' If the memory cannot be allocated, or below cannot be locked, the dialog is not shown
         ' and no property, flag or error number changes.
         If hMem = 0 Then Exit Sub
@@ -1051,7 +1061,7 @@ ShowOpenCancel:
 
         '  pointer value
         '  This copies the contents of the Font buffer into dynamic
-        MoveMemory(lpMem, sLF, Len(sLF))
+        MoveMemory(lpMem, sLF, System.Runtime.InteropServices.Marshal.SizeOf(sLF))
         '  memory at the lpMem pointer
         With sCF
             .lStructSize = Len(sCF)
@@ -1079,7 +1089,7 @@ ShowOpenCancel:
         End If
 
         '  copy the memory to the logfont buffer
-        MoveMemory(sLF, lpMem, Len(sLF))
+        MoveMemory(sLF, lpMem, System.Runtime.InteropServices.Marshal.SizeOf(sLF))
         '  release allocated memory
 
         r = GlobalUnlock(hMem)
@@ -1110,7 +1120,7 @@ ShowOpenCancel:
             ' This is the reverse conversion. Abs makes a negative height, which LOGFONT uses for
             ' the character height, give the same size. Example: 13 * 0.75 = 9.75, stored in the
             ' Short as 10.
-            Me.mintFontSize = Math.Abs(sLF.lfHeight * (72 / GetDeviceCaps(mobjForm.Handle.ToInt32(), LOGPIXELSY)))
+            Me.mintFontSize = Math.Abs(sLF.lfHeight * (72 / lngLogPixelsYPerInch))
             Me.mblnFontStrikethru = CBool(sLF.lfStrikeOut * -1)
             Me.mblnFontUnderline = CBool(sLF.lfUnderline * -1)
             Me.mlngColor = sCF.rgbColors
