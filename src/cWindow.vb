@@ -146,6 +146,13 @@ Friend Class cWindow
                           ByRef lpvParam As Object, _
                           ByVal fuWinIni As Integer) As Integer
 
+    Private Declare Function SystemParametersInfo Lib "user32" _
+                          Alias "SystemParametersInfoA" ( _
+                          ByVal uAction As Integer, _
+                          ByVal uParam As Integer, _
+                          ByRef lpvParam As NONCLIENTMETRICS, _
+                          ByVal fuWinIni As Integer) As Integer
+
     Private Declare Function GetDeviceCaps Lib "gdi32" ( _
                         ByVal hdc As Integer, _
                         ByVal nIndex As Integer) As Integer
@@ -181,9 +188,9 @@ Friend Class cWindow
 
         ' ウィンドウハンドルの取得
         StrName = My.Application.Info.Title
-        ' Looks for a top-level window with the literal class name and a title equal to this
+        ' Looks for a top-level window of any class with a title equal to this
         ' application's title. The result is 0 when no such window exists.
-        lngWindow = FindWindow("ThunderRT6Main", StrName)
+        lngWindow = FindWindow(vbNullString, StrName)
 
         ' アクティブウィンドウの取得
         lngWindowActive = GetLastActivePopup(lngWindow)
@@ -279,8 +286,8 @@ Friend Class cWindow
         End With
 
         ' ステータスバーのフォントサイズ等を取得する
-        ncm.cbSize = Len(ncm)
-        lngRet = SystemParametersInfo(SPI_GETNONCLIENTMETRICS, Len(ncm), ncm, 0)
+        ncm.cbSize = System.Runtime.InteropServices.Marshal.SizeOf(ncm)
+        lngRet = SystemParametersInfo(SPI_GETNONCLIENTMETRICS, ncm.cbSize, ncm, 0)
         With ncm
 
             If lngRet <> 0 Then
@@ -291,7 +298,9 @@ Friend Class cWindow
                 strName = Left$(.lfStatusFont.lffacename, InStr(.lfStatusFont.lffacename, Chr(0)) - 1)
                 ' lfHeight is in device units and may be negative. Points = |height| × 72 / dpi,
                 ' e.g. -12 at 96 dpi gives 9 pt.
-                sglSize = Math.Abs(.lfStatusFont.lfHeight * (72 / GetDeviceCaps(objForm.Handle, LOGPIXELSY)))
+                Using g As System.Drawing.Graphics = objForm.CreateGraphics()
+                    sglSize = Math.Abs(.lfStatusFont.lfHeight * (72 / g.DpiY))
+                End Using
                 blnStrikethrough = IIf(.lfStatusFont.lfStrikeOut = 0, False, True)
                 blnUnderLine = IIf(.lfStatusFont.lfUnderline = 0, False, True)
             Else
