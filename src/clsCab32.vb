@@ -57,6 +57,7 @@ Friend Class clsCab32
 
         ' Starts as False so any exit through the error handler reports failure.
         FncCabcmp = False
+        pstrErrMsg = ""
 
         Dim iRC As Integer   ' 戻り値
         Dim strCmdLine As String
@@ -122,7 +123,11 @@ Friend Class clsCab32
                 DelExtFileName = FncDelExt(pstrInFile)
 
                 strCmdLine = strCmdLine & " "
-                strCmdLine = strCmdLine & Chr(34) & pstrOutFile & Chr(34)
+                If pstrOutFile = "" Then
+                    strCmdLine = strCmdLine & Chr(34) & DelExtFileName & ".cab" & Chr(34)
+                Else
+                    strCmdLine = strCmdLine & Chr(34) & pstrOutFile & Chr(34)
+                End If
                 strCmdLine = strCmdLine & " "
                 strCmdLine = strCmdLine & Chr(34) & strTargetDir & Chr(34)
                 strCmdLine = strCmdLine & " "
@@ -164,7 +169,7 @@ Friend Class clsCab32
         Exit Function
 
 ErrHundler:
-        ' A message already stored is kept; the runtime error text is used only when none is set.
+        ' A message already stored by this call is kept; the runtime error text is used only when none is set.
         If pstrErrMsg = "" Then
             pstrErrMsg = Err.Description
         End If
