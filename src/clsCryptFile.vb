@@ -199,11 +199,11 @@ Friend Class clsCryptFile
                     ByRef phUserKey As Integer) As Integer
 
     Private Declare Function CryptExportKey Lib "advapi32.dll" _
-                   (ByVal hKey As Integer, _
+                   (ByVal hKey As IntPtr, _
                     ByVal hExpKey As Integer, _
                     ByVal dwBlobType As Integer, _
                     ByVal dwFlags As Integer, _
-                    ByRef pbData As Object, _
+                    ByVal pbData() As Byte, _
                     ByRef pdwDataLen As Integer) As Integer
 
     Private Declare Function CryptDestroyKey Lib "advapi32.dll" _
@@ -243,7 +243,7 @@ Friend Class clsCryptFile
                     ByVal hHash As Integer, _
                     ByVal Final As Integer, _
                     ByVal dwFlags As Integer, _
-                    ByRef pbData As Object, _
+                    ByVal pbData() As Byte, _
                     ByRef pdwDataLen As Integer) As Integer
 
     Private Declare Function CryptReleaseContext Lib "advapi32.dll" _
@@ -255,7 +255,7 @@ Friend Class clsCryptFile
 
     Private Declare Function CryptImportKey Lib "advapi32.dll" _
                    (ByVal hProv As Integer, _
-                    ByRef pbData As Object, _
+                    ByVal pbData() As Byte, _
                     ByVal dwDataLen As Integer, _
                     ByVal hPubKey As Integer, _
                     ByVal dwFlags As Integer, _
@@ -331,7 +331,7 @@ Friend Class clsCryptFile
 
             '2回呼び出してエクスポート用キーBLOBの長さを取得
             lngResult = CryptExportKey(hSessionKey, hUserKey, _
-                            SIMPLEBLOB, 0, 0, lngSessionKeyBlobLen)
+                            SIMPLEBLOB, 0, Nothing, lngSessionKeyBlobLen)
             If lngResult = 0 Then
                 strErrMsg = "CryptExportKey Error!"
                 GoTo errorHandle
@@ -345,7 +345,7 @@ Friend Class clsCryptFile
 
             'SIMPLEBLOBタイプでCSPセッションキーのエクスポート
             lngResult = CryptExportKey(hSessionKey, hUserKey, _
-                            SIMPLEBLOB, 0, bytSessionKeyBlob(0), lngSessionKeyBlobLen)
+                            SIMPLEBLOB, 0, bytSessionKeyBlob, lngSessionKeyBlobLen)
             If lngResult = 0 Then
                 strErrMsg = "CryptExportKey Error!"
                 GoTo errorHandle
@@ -389,6 +389,10 @@ Friend Class clsCryptFile
         Dim objfsInStm As New System.IO.FileStream(strFileIn, System.IO.FileMode.Open, System.IO.FileAccess.Read)
         Dim objfsOutStm As New System.IO.FileStream(strFileOut, System.IO.FileMode.Create, System.IO.FileAccess.Write)
         Dim bytBuffer() As Byte
+        If strPassWord = "" Then
+            objfsOutStm.Write(BitConverter.GetBytes(lngSessionKeyBlobLen), 0, 4)
+            objfsOutStm.Write(bytSessionKeyBlob, 0, lngSessionKeyBlobLen)
+        End If
 
         Do
             'ファイルを分割して読み込み
@@ -429,6 +433,8 @@ errorHandle:
         fResult = False
 
 ExitHere:
+        If Not objfsInStm Is Nothing Then objfsInStm.Close()
+        If Not objfsOutStm Is Nothing Then objfsOutStm.Close()
         CryptDestroyKey(hSessionKey)
         CryptDestroyKey(hUserKey)
         CryptDestroyHash(hHash)
@@ -547,9 +553,10 @@ errorHandle:
                                  ByVal strPassWord As String) As Boolean
 
         Dim fResult As Boolean = False
-        Dim hProv As Integer, hSessionKey As Integer, hHash As Integer, hExpKey As Integer, lngImportedKey As Integer
+        Dim hProv As Integer, hSessionKey As Integer, hHash As Integer
         Dim bytSessionKeyBlob() As Byte
         Dim lngImportedKeyLen As Integer
+        Dim objKeyReader As System.IO.BinaryReader
         Dim i As Integer
         Dim lngBuffSize As Integer
         Dim bytBuff() As Byte
@@ -585,7 +592,11 @@ errorHandle:
         If strPassWord = "" Then
 
             '既定のキーであれば、ここでセッションキーを保存していた場合はは読込み
+            objKeyReader = New System.IO.BinaryReader(New System.IO.FileStream(strFileIn, System.IO.FileMode.Open, System.IO.FileAccess.Read))
+            lngImportedKeyLen = objKeyReader.ReadInt32()
             ReDim bytSessionKeyBlob(lngImportedKeyLen - 1)
+            objKeyReader.Read(bytSessionKeyBlob, 0, lngImportedKeyLen)
+            objKeyReader.Close()
 
             lngResult = CryptImportKey(hProv, bytSessionKeyBlob, lngImportedKeyLen, _
                                         0, 0, hSessionKey)
@@ -631,6 +642,9 @@ errorHandle:
         Dim objfsOutStm As New System.IO.FileStream(strFileOut, System.IO.FileMode.Create, System.IO.FileAccess.Write)
         Dim bytBuffer() As Byte
         Dim lngSizeToDecrypt As Integer
+        If strPassWord = "" Then
+            objfsInStm.Position = 4 + lngImportedKeyLen
+        End If
 
         ReDim bytBuffer(lngBufferSize - 1)
 
@@ -645,7 +659,7 @@ errorHandle:
             lngSizeToDecrypt = lngReadSize
             'Decryption Algorithm
             lngResult = CryptDecrypt(hSessionKey, 0, lngFinal, _
-                            0, bytBuffer(0), lngSizeToDecrypt)
+                            0, bytBuffer, lngSizeToDecrypt)
             If lngResult = 0 Then
                 strErrMsg = "CryptDecrypt Error!"
                 GoTo errorHandle
@@ -669,8 +683,12 @@ errorHandle:
         fResult = False
 
 ExitHere:
-        CloseHandle(lngImportedKey)
-        CloseHandle(hExpKey)
+        If Not objKeyReader Is Nothing Then objKeyReader.Close()
+        If Not objfsInStm Is Nothing Then objfsInStm.Close()
+        If Not objfsOutStm Is Nothing Then objfsOutStm.Close()
+        CryptDestroyKey(New IntPtr(hSessionKey))
+        CryptDestroyHash(New IntPtr(hHash))
+        CryptReleaseContext(hProv, 0)
 
         If fResult = False Then
             If Err.Description = vbNullString Then
