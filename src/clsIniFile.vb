@@ -52,10 +52,11 @@ Friend Class clsIniFile
      Arguments As String) As Integer
 
     ''' <summary>
-    ''' With only this flag, FormatMessage looks the code up in the system message table and writes
-    ''' into the buffer the caller supplies.
+    ''' FormatMessage looks the code up in the system message table and writes into the buffer the
+    ''' caller supplies; with FORMAT_MESSAGE_IGNORE_INSERTS it leaves %1-style inserts unfilled.
     ''' </summary>
     Private Const FORMAT_MESSAGE_FROM_SYSTEM = &H1000   ' システムメッセージテーブルよりめっせーじの検索
+    Private Const FORMAT_MESSAGE_IGNORE_INSERTS = &H200
     '-------------------------------------------------------------------------------
     '   機能    ：Win32APIを使用しiniファイルの設定値を読み込む（数値）
     '   引数    ：
@@ -119,7 +120,7 @@ Friend Class clsIniFile
         ' of characters written, and Left keeps only those, e.g. 30 returned keeps the first 30.
         sMsg = Space(256)
 
-        sFlag = FORMAT_MESSAGE_FROM_SYSTEM
+        sFlag = FORMAT_MESSAGE_FROM_SYSTEM Or FORMAT_MESSAGE_IGNORE_INSERTS
         ' Language id 0 lets the system choose the message language.
         sLcode = FormatMessage(sFlag, 0, lCode, 0, sMsg, 256, 0)
         If sLcode > 0 Then
@@ -152,10 +153,13 @@ errFncMessageText:
         On Error GoTo errWriteValue
 
         Dim lngRetCode As Integer   '戻り値
-        WritePrivateProfileString(garSection, garKey, garValue, garFileName)
-        ' The API's return value is not used. Success is judged only by the last Win32 error, read
-        ' straight after the call before any other API call can overwrite it.
-        lngRetCode = Err.LastDllError
+        If WritePrivateProfileString(garSection, garKey, garValue, garFileName) <> 0 Then
+            lngRetCode = 0
+        Else
+            ' On failure the last Win32 error is read straight after the call before any other
+            ' API call can overwrite it.
+            lngRetCode = Err.LastDllError
+        End If
 
         Select Case lngRetCode
             Case 0
@@ -171,9 +175,9 @@ errFncMessageText:
         Exit Function
 
 errWriteValue:
-        ' The error path also reports False, with a message built from the VB error number.
+        ' The error path also reports False, with a message built from the VB error description.
         WriteValueString = False
-        pstrErrMsg = FncMessageText(Err.Number)
+        pstrErrMsg = Err.Description
         pstrErrMsg = "WriteValue INIﾌｧｲﾙ書込みｴﾗｰ。 " & pstrErrMsg
 
     End Function
