@@ -50,7 +50,8 @@ Friend Class clsMail
         Dim pIntPopPort As String = String.Empty
 
         FncSendMail = False
-        ' The POP login in mode 1 and the SMTP connection both use the host set by SetSMTP.
+        ' The SMTP connection uses the host set by SetSMTP. The POP login in mode 1 uses the host
+        ' set by SetPOP when one is set, otherwise the SMTP host.
         pStrPopServer = pstrSMTP
         Dim mailto As String = ""
 
@@ -107,9 +108,21 @@ Friend Class clsMail
         ' Body メール本文に対して一つ以上のMIME パートを設定
         ' 本文
         Dim doc As New MimeMessage()
-        ' The sender and recipient get an empty display name.
+        ' The sender and recipients get an empty display name.
         doc.From.Add(New MailboxAddress("", MailFrom))
-        doc.To.Add(New MailboxAddress("", mailto))
+        For Each addr As String In mailto.Split(ControlChars.Tab)
+            doc.To.Add(New MailboxAddress("", addr))
+        Next
+        If Not String.IsNullOrEmpty(pstrCc) Then
+            For Each addr As String In pstrCc.Split(ControlChars.Tab)
+                doc.Cc.Add(New MailboxAddress("", addr))
+            Next
+        End If
+        If Not String.IsNullOrEmpty(pstrBcc) Then
+            For Each addr As String In pstrBcc.Split(ControlChars.Tab)
+                doc.Bcc.Add(New MailboxAddress("", addr))
+            Next
+        End If
 
         MailSubject = pstrSubject
         doc.Subject = MailSubject
@@ -128,7 +141,8 @@ Friend Class clsMail
             .FileName = Path.GetFileName(MailFile)
         }
 
-        ' File.OpenRead keeps the attachment file open until its stream is disposed after sending.
+        ' File.OpenRead keeps the attachment file open until its stream is disposed in the Finally
+        ' below, whether or not the send succeeds.
         ' The part is always labelled text/plain and sent as Base64, named after the file's last
         ' path segment.
         Dim body As New Multipart("mixed") From {
@@ -157,7 +171,7 @@ Friend Class clsMail
 
                     ' The POP login must succeed before SMTP is tried. On failure the POP error is
                     ' already in pstrErrMsg, and leaving the Using block disposes the client.
-                    If Pop3(pStrPopServer, CInt(pIntPopPort), pstrUserId, pstrPassWord) = False Then
+                    If Pop3(If(String.IsNullOrEmpty(pstrPOP), pStrPopServer, pstrPOP), CInt(pIntPopPort), pstrUserId, pstrPassWord) = False Then
                         Exit Function
                     End If
                     ' -- POP before SMTP
@@ -183,14 +197,12 @@ Friend Class clsMail
                 ' Only modes 2 to 4 log in to SMTP. MailKit picks the mechanism from what the
                 ' server offers, not from the mode number. Removing XOAUTH2 keeps the password
                 ' from being offered as an OAuth token.
-                If pintCertify > 1 Then
+                If pintCertify > 1 AndAlso pintCertify < 5 Then
                     client.AuthenticationMechanisms.Remove("XOAUTH2")
                     client.Authenticate(pstrUserId, pstrPassWord)
                 End If
                 client.Send(doc)
                 client.Disconnect(True)
-                ' Closes the attachment file opened while building the message.
-                attachment.Content.Stream.Dispose()
 
                 doc = Nothing
 
@@ -199,6 +211,9 @@ Friend Class clsMail
 
             Catch ex As Exception
                 pstrErrMsg = ex.ToString
+            Finally
+                ' Closes the attachment file opened while building the message, whatever the outcome.
+                attachment.Content.Stream.Dispose()
             End Try
 
         End Using
