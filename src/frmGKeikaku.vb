@@ -80,6 +80,7 @@ Friend Class frmGKeikaku
         Select Case KeyCode
             Case System.Windows.Forms.Keys.S
                 If Command1.Enabled Then '// [Ctrl] + [S]
+                    GRDHEAD.Focus()
                     CheckItem()
                     KeyCode = 0
                     ' The key stops here: Mono's grid begins an edit on Ctrl+S, which on the new row adds a blank row.
@@ -100,7 +101,8 @@ Friend Class frmGKeikaku
             If MsgBox("画面内は編集されていますが、破棄して終了しますか?", MsgBoxStyle.Critical Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 Cancel = False
             Else
-                Cancel = True
+                eventArgs.Cancel = True
+                Exit Sub
             End If
         End If
 
@@ -241,7 +243,7 @@ Friend Class frmGKeikaku
                 For Y = 0 To GRDTSUMIDEN1.Columns.Count - 1
                     GRDTSUMIDEN1(Y, 0).Value = ""
                 Next
-            Else
+            ElseIf Not GRDTSUMIDEN1.CurrentRow.IsNewRow Then
                 GRDTSUMIDEN1.Rows.Remove(GRDTSUMIDEN1.CurrentRow)
             End If
             GRDTSUMIDEN1.Focus()
@@ -273,6 +275,7 @@ Friend Class frmGKeikaku
         Dim Cnt As Integer
         Dim strErrLine As String
         Dim ErrLine As String
+        Dim WDataPos As Integer
         On Error GoTo ErrorHandler_Renamed
         ' The confirmation is skipped when gCommand is True.
         If mblnEdit = False Then
@@ -303,7 +306,6 @@ Friend Class frmGKeikaku
             mblnUpdate = True
 
             Dim stbuff As String = ""
-            Dim WDataPos As Integer
 
 
             Cnt = 0
@@ -311,7 +313,7 @@ Friend Class frmGKeikaku
 
             WDataPos = FreeFile()
             FileOpen(WDataPos, strReturn, OpenMode.Input)
-            Do While Not EOF(1)
+            Do While Not EOF(WDataPos)
                 Dim rtn As Integer
                 Dim StrArray() As String
                 Dim cnvIN As mdlFenreraCvName.mtypCnvName_IN
@@ -382,7 +384,7 @@ Friend Class frmGKeikaku
 
                         ' With gCommand True only the cell at gRow and gCol is coloured.
                         If gCommand = True Then
-                            If gRow = cnvIN.V_Code And gCol = f30(cnvIN.H_Code) Then
+                            If gRow = cnvIN.V_Code And gCol = f30(cnvIN.H_Code - 1) Then
                                 If StrArray(8) = "0" Then
                                     .Item(gCol, gRow).Style.BackColor = ERRBKCOLOR
                                     errFlg = True
@@ -520,6 +522,10 @@ NextData:
 ' Any runtime error in CheckItem ends here, reporting a possibly damaged header along with
 ' gStrCommand.
 ErrorHandler_Renamed:
+        If mblnUpdate Then
+            FileClose(WDataPos)
+            mblnUpdate = False
+        End If
         SetMsgBox("エラーが発生しました" & vbCrLf & "報告データ内のヘッダ部が破損している可能性があります" & vbCrLf & "コマンドライン = " & gStrCommand, MsgBoxStyle.Critical, Me.Text)
     End Function
 
