@@ -95,6 +95,7 @@ Friend Class frmGenyuSyori
 						
 						' Ctrl+S follows the enabled state of the save button.
 						If Command1.Enabled = False Then Exit Sub
+						GRDHEAD.Focus()
 						CheckItem()
 						KeyCode = 0
 						
@@ -135,6 +136,11 @@ Friend Class frmGenyuSyori
 			End If
 		End If
 		
+		If Cancel Then
+			eventArgs.Cancel = Cancel
+			Exit Sub
+		End If
+
 		HaitaOut(Me.Tag)
         My.Forms.frmMain.SetErrMsg(Me, Nothing)
 		SetFrmMove(Me)
@@ -388,7 +394,7 @@ Friend Class frmGenyuSyori
             ' Each line is either a marker (COMPLETE, HEADER-ERROR, LINE-ERROR) that ends the
             ' read, or a comma-separated finding. A finding line with fewer than ten fields raises
             ' an index error.
-            Do Until EOF(1)
+            Do Until EOF(intFF)
                 Dim cvRET_OUT As mdlFenreraCvName.mtypCnvName_OUT
 
                 ' LineNo counts the marker too, so LineNo 1 after the loop means COMPLETE was the
@@ -430,7 +436,7 @@ Friend Class frmGenyuSyori
                     If gLng_Convert_ListCaption(convRET_IN, cvRET_OUT) >= 0 Then
 
                         strValue = Me.Text & ","
-                        Dim Col2 As Integer
+                        Dim Col2 As Integer = 0
 
 
                         grd = GRDSYORI1
@@ -464,18 +470,18 @@ Friend Class frmGenyuSyori
                             End If
                         End If
 
-                        ' Here gCol is used as a grid column as it stands, without the mapping
-                        ' above.
+                        ' Here gCol is compared with the checker's column code; the cell uses
+                        ' the grid column Col2 mapped above.
                         If gCommand Then
                             If gRow = convRET_IN.V_Code And gCol = convRET_IN.H_Code Then
                                 If spLine(8) = "0" Then
-                                    grd(gCol, gRow).Style.BackColor = ERRBKCOLOR
+                                    grd(Col2, gRow).Style.BackColor = ERRBKCOLOR
                                     SaveFlg = True
                                 Else
                                     ' A warning never overwrites an error colour already on the
                                     ' cell, but an error always does.
-                                    If grd(gCol, gRow).Style.BackColor <> ERRBKCOLOR Then
-                                        grd(gCol, gRow).Style.BackColor = WNGBKCOLOR
+                                    If grd(Col2, gRow).Style.BackColor <> ERRBKCOLOR Then
+                                        grd(Col2, gRow).Style.BackColor = WNGBKCOLOR
                                     End If
                                 End If
                             End If
@@ -529,9 +535,9 @@ Friend Class frmGenyuSyori
             ElseIf blnLinErr Then
 
                 If SetMsgBox("エラーが発生しました" & vbCrLf & "報告データ内の不可視項目が破損している可能性があります" & vbCrLf & "ヘッダ項目を修正しますか？", MsgBoxStyle.YesNo, Me.Text) = MsgBoxResult.Yes Then
-                    For LineNo = 1 To GRDSYORI1.Rows.Count - 1
+                    For LineNo = 0 To GRDSYORI1.Rows.Count - 1
                         GRDSYORI1.Item(GRDSYORI1.Columns.Count - 1, LineNo).Value = _
-                        cInputBox("ヘッダを編集してください(" & CStr(LineNo) & "行目)", "編集", GRDSYORI1(GRDSYORI1.Columns.Count - 1, LineNo).Value)
+                        cInputBox("ヘッダを編集してください(" & CStr(LineNo + 1) & "行目)", "編集", GRDSYORI1(GRDSYORI1.Columns.Count - 1, LineNo).Value)
                     Next
                     LineNo = 0
                 End If
@@ -642,7 +648,7 @@ INTEGRITY_CHK:
         'close files
 
         On Error Resume Next
-        FileClose(1)
+        FileClose(intFF)
     End Function
 
     ''' <summary>
@@ -1073,8 +1079,9 @@ INTEGRITY_CHK:
             Ret = Chofuku(GRD(Col, Row).Value, Row)
 
             If Ret Then
-                ' Tells AfterEdit to skip its next run; the duplicate value itself stays in the
-                ' cell.
+                ' Tells AfterEdit to skip its next run; the cell gets back the code still held
+                ' by its partner row in the same block (Row Xor 1).
+                GRD(Col, Row).Value = GRD(Col, Row Xor 1).Value
                 mCancel = True
                 Exit Sub
             End If
