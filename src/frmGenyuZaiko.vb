@@ -82,6 +82,7 @@ Friend Class frmGenyuZaiko
 						' Ctrl+S is ignored when saving is disabled, the same rule as for the
 						' update button.
 						If Command1.Enabled = False Then Exit Sub
+						Call GRDHEAD.Focus()
 						Call CheckItem()
 						
 						KeyCode = 0
@@ -109,7 +110,11 @@ Friend Class frmGenyuZaiko
 			End If
 		End If
 		
-		' The steps from here on run whether or not the close was cancelled.
+		' The steps from here on run only when the close goes ahead.
+		If Cancel = True Then
+			eventArgs.Cancel = True
+			Exit Sub
+		End If
 		If Command1.Enabled = True Then
 			' HaitaOut is called only when Command1 is enabled.
 			Call HaitaOut(Me.Tag)
@@ -813,7 +818,7 @@ Friend Class frmGenyuZaiko
             ' the message text.
             FileOpen(lngField, MsgErrLine, OpenMode.Input) 'OPEN FOR INPUT!
 
-            Do While Not EOF(1)
+            Do While Not EOF(lngField)
                 ' Cnt3 counts every line read, keyword included, so Cnt3 = 1 after COMPLETE means
                 ' the check reported nothing.
                 Cnt3 = Cnt3 + 1
@@ -901,6 +906,7 @@ Friend Class frmGenyuZaiko
                                         Case 0
                                             MsgErrMsg = MsgErrMsg & CStr(0)
                                             GRD.Select()
+                                            shubetsu_2 = -1
                                         Case 1 To 3
                                             MsgErrMsg = MsgErrMsg & CStr(-1)
                                             GRD.Select()
@@ -914,32 +920,32 @@ Friend Class frmGenyuZaiko
                                     '編集モードならエラーを表示する
                                     If gCommand = True Then
                                         ' In single-record mode only the finding at gRow/gCol
-                                        ' colours a cell, and it colours it at those raw
-                                        ' coordinates.
+                                        ' colours a cell, at its row and column within the
+                                        ' tab.
                                         If gRow = CInt(typCnvName_In.V_Code) And gCol = CInt(typCnvName_In.H_Code) Then
                                             If LineData(8) = "0" Then
                                                 'エラーの場合
-                                                GRD.Item(gCol, gRow).Style.BackColor = ERRBKCOLOR
+                                                If shubetsu_2 >= 0 Then GRD.Item(shubetsu_2, low).Style.BackColor = ERRBKCOLOR
                                                 ' Kbn24 records that at least one finding is an
                                                 ' error rather than a warning, and it decides which
                                                 ' save prompt follows.
                                                 Kbn24 = True
                                             Else
                                                 '警告の場合
-                                                If GRD.Item(gCol, gRow).Style.BackColor <> ERRBKCOLOR Then
+                                                If shubetsu_2 >= 0 AndAlso GRD.Item(shubetsu_2, low).Style.BackColor <> ERRBKCOLOR Then
                                                     'すでにエラーがなっている場合は警告にしない
-                                                    GRD.Item(gCol, gRow).Style.BackColor = WNGBKCOLOR
+                                                    GRD.Item(shubetsu_2, low).Style.BackColor = WNGBKCOLOR
                                                 End If
                                             End If
                                         End If
                                     Else
                                         If LineData(8) = "0" Then
                                             'エラーの場合
-                                            GRD.Item(shubetsu_2, low).Style.BackColor = ERRBKCOLOR
+                                            If shubetsu_2 >= 0 Then GRD.Item(shubetsu_2, low).Style.BackColor = ERRBKCOLOR
                                             Kbn24 = True
                                         Else
                                             '警告の場合
-                                            If GRD.Item(shubetsu_2, low).Style.BackColor <> ERRBKCOLOR Then
+                                            If shubetsu_2 >= 0 AndAlso GRD.Item(shubetsu_2, low).Style.BackColor <> ERRBKCOLOR Then
                                                 'すでにエラーがなっている場合は警告にしない
                                                 GRD.Item(shubetsu_2, low).Style.BackColor = WNGBKCOLOR
                                             End If
@@ -1106,6 +1112,7 @@ Friend Class frmGenyuZaiko
 
         Exit Function
 ErrorHandle:
+        If lngField > 0 Then FileClose(lngField)
         Call SetMsgBox("エラーが発生しました" & vbCrLf & "報告データ内のヘッダ部が破損している可能性があります" & vbCrLf & "コマンドライン = " & gStrCommand, MsgBoxStyle.Critical, Me.Text)
         Exit Function
     End Function
