@@ -106,6 +106,7 @@ Friend Class frmJisseki
 						' Ctrl+S saves only when the Save button is enabled, the same condition
 						' the button itself has.
 						If Command1.Enabled = True Then
+							GRDHEAD.Focus()
 							Call CheckItem()
 							KeyCode = 0
 							' The key stops here: Mono's grid begins an edit on Ctrl+S, which on the new row adds a blank row.
@@ -139,13 +140,17 @@ Friend Class frmJisseki
 			End If
 		End If
 
-		' These calls run before the user's answer is written back to eventArgs.
+		' A cancelled close keeps the form open and skips the cleanup below.
+		If Cancel = True Then
+			eventArgs.Cancel = True
+			Exit Sub
+		End If
+		' These calls run only when the close goes ahead.
 		Call HaitaOut(Me.Tag)
 		frmMain.SetErrMsg(Me, Nothing)
 		Call SetFrmMove(Me)
 		Call QuitExec(Me)
 
-		' eventArgs.Cancel is assigned only here, after the cleanup calls above.
 		eventArgs.Cancel = Cancel
 	End Sub
 
@@ -535,6 +540,7 @@ Friend Class frmJisseki
         ' A duplicate code ends here, before the name lookup, the row addition and the totals run.
         If Col = 1 Then
             If Chofuku(tmp, Row) = True Then
+                GRDSEIYUJO1.Item(Col, Row).Value = ""
                 Exit Sub
             End If
         End If
@@ -662,7 +668,7 @@ Friend Class frmJisseki
 			FileOpen(lngFileNo, strLine, OpenMode.Input)
 			'読込む
 
-            Do Until EOF(1)
+            Do Until EOF(lngFileNo)
 				' snLine counts every line read, including the marker line. A value of 1 therefore
 				' means the first line was COMPLETE.
 				snLine = snLine + 1
@@ -708,11 +714,12 @@ Friend Class frmJisseki
                         p_strCrtName = p_strCrtName & CStr(1) & ","
                         p_strCrtName = p_strCrtName & CStr(iRow) & ","
 
-						' Item codes 1..3 give column -1. Codes above 3 give code minus 4, so code
-						' 7 gives 3.
+						' Item codes 0..3 give no cell (-1). Codes above 3 give code minus 4, so
+						' code 7 gives 3.
 						Select Case strItem.H_Code
 							Case 0
 								p_strCrtName = p_strCrtName & CStr(0)
+								posCol = -1
 							Case 1 To 3
 								p_strCrtName = p_strCrtName & CStr(-1)
                                 posCol = -1
@@ -732,20 +739,20 @@ Friend Class frmJisseki
                                 ' An error colour is never replaced by a warning, so a cell with
                                 ' both kinds of message stays in the error colour.
                                 If Field(8) = "0" Then
-                                    Grd.Item(gCol, gRow).Style.BackColor = ERRBKCOLOR
+                                    If posCol >= 0 Then Grd.Item(posCol, gRow).Style.BackColor = ERRBKCOLOR
                                     ErrItem = True
                                 Else
-                                    If Grd.Item(gCol, gRow).Style.BackColor <> ERRBKCOLOR Then
-                                        Grd.Item(gCol, gRow).Style.BackColor = WNGBKCOLOR
+                                    If posCol >= 0 AndAlso Grd.Item(posCol, gRow).Style.BackColor <> ERRBKCOLOR Then
+                                        Grd.Item(posCol, gRow).Style.BackColor = WNGBKCOLOR
                                     End If
                                 End If
                             End If
                         Else
                             If Field(8) = "0" Then
-                                Grd.Item(posCol, strItem.V_Code).Style.BackColor = ERRBKCOLOR
+                                If posCol >= 0 Then Grd.Item(posCol, strItem.V_Code).Style.BackColor = ERRBKCOLOR
                                 ErrItem = True
                             Else
-                                If Grd.Item(posCol, strItem.V_Code).Style.BackColor <> ERRBKCOLOR Then
+                                If posCol >= 0 AndAlso Grd.Item(posCol, strItem.V_Code).Style.BackColor <> ERRBKCOLOR Then
                                     Grd.Item(posCol, strItem.V_Code).Style.BackColor = WNGBKCOLOR
                                 End If
                             End If
@@ -880,6 +887,10 @@ Friend Class frmJisseki
 ' The header message is shown for any runtime error that reaches here, together with the command
 ' line.
 L0:
+        If mblnUpdate = True Then
+            mblnUpdate = False
+            If lngFileNo <> 0 Then FileClose(lngFileNo)
+        End If
         SetMsgBox("エラーが発生しました" & vbCrLf & _
                   "報告データ内のヘッダ部が破損している可能性があります" & vbCrLf & _
                   "コマンドライン = " & gStrCommand, MsgBoxStyle.Critical, Me.Text)
