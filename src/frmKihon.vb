@@ -216,7 +216,9 @@ Partial Friend Class frmKihon
             sBuf = vbNullString
             Status(sBuf)
         Else
+            mB = True
             cboKigyo.SelectedIndex = -1
+            mB = False
             ' The not-found message waits for a full 3-character code (txtKigyo.MaxLength is 3),
             ' so it does not appear while the code is still being typed.
             If Len(txtKigyo.Text) = 3 Then
@@ -233,7 +235,7 @@ Partial Friend Class frmKihon
             mB = True
             txtKigyo.Text = mKigyo(cboKigyo.SelectedIndex).KigyoCode
             mB = False
-        Else
+        ElseIf Not mB Then
             txtKigyo.Text = CStr(Nothing)
         End If
     End Sub
