@@ -307,7 +307,7 @@ Partial Class frmMain
         '
         Me._mnudisp_0.Name = "_mnudisp_0"
         Me._mnudisp_0.Size = New System.Drawing.Size(179, 22)
-        Me._mnudisp_0.Text = "重ねて表示(&H)"
+        Me._mnudisp_0.Text = "重ねて表示(&C)"
         '
         '_mnudisp_1
         '
