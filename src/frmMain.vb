@@ -276,6 +276,7 @@ FINISH:
         Dim bolHead As Boolean = True
         ' File numbers 1 and 2 stay open until after the loop, so they must not be in use
         ' elsewhere during the read.
+        Try
         FileOpen(1, strFileName, OpenMode.Input)
         Select Case ActiveMdiChild.Name
             Case "frmGKeikaku"
@@ -402,6 +403,13 @@ FINISH:
                 PrintLine(2, strBuf)
             End If
         Loop
+        Catch ex As IndexOutOfRangeException
+            FileClose(1)
+            FileClose(2)
+            MsgBox("CSVファイルの読み込みに失敗しました", vbCritical)
+            mnuCsv.Enabled = True
+            Exit Sub
+        End Try
 
         FileClose(1)
         FileClose(2)
