@@ -143,7 +143,7 @@ Dim strMailAdress As String
 
         'パス生成
         strPath = p_strWorkSpace & "\Temp"
-        ' This name is reserved. cmdAdd_Click and Form_OLEDragDrop reject attachments with it,
+        ' This name is reserved. cmdAdd_Click and lstFile_DragDrop reject attachments with it,
         ' because Output mode below replaces an existing file, and an attachment copied here under
         ' this name would be lost.
         strPath = strPath & "\MAIN_TEXT.txt"
@@ -248,11 +248,11 @@ Dim strPath As String
             strPath = strPath & "\WorkSpace" & Now.ToString("_yyMMddHHmmss")
         End If
 
-        ' Stored before MkDir, so the caller still has the path to remove if MkDir fails.
-        p_strWorkSpace = strPath
-
         'フォルダ作成
         MkDir(strPath)
+
+        ' Stored only after MkDir, so a failed MkDir leaves another send's folder alone.
+        p_strWorkSpace = strPath
 
         '返り値設定
         FncCrtWorkSpace = True
@@ -949,8 +949,8 @@ Dim strNow As String
         '作業フォルダ生成
         blnRet = FncCrtWorkSpace(strMsg)
         If blnRet = False Then
-            ' If FncCrtWorkSpace failed at the folder check, p_strWorkSpace is still the empty
-            ' string, because that function clears it before reading settings.
+            ' p_strWorkSpace is still the empty string here: FncCrtWorkSpace sets it only after
+            ' MkDir.
             blnRet = FncDeleteFolder(p_strWorkSpace, "")
             'マウスポインタ既定値に
             Me.Cursor = System.Windows.Forms.Cursors.Default
@@ -1183,9 +1183,9 @@ LocalErr:
 
     End Sub
     Private Sub lstFile_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstFile.DragEnter
-        ' Only drags that carry string data are allowed to copy. Everything else is shown as not
-        ' droppable.
-        If e.Data.GetDataPresent(GetType(String)) Then
+        ' Only drags that carry string data or dropped files are allowed to copy. Everything else
+        ' is shown as not droppable.
+        If e.Data.GetDataPresent(GetType(String)) OrElse e.Data.GetDataPresent(System.Windows.Forms.DataFormats.FileDrop) Then
             '選択された文字列の場合、［コピー］を許可する
             e.Effect = DragDropEffects.Copy
         Else
@@ -1195,10 +1195,24 @@ LocalErr:
 
     End Sub
     Private Sub lstFile_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstFile.DragDrop
+        'ファイルがドロップされた場合
+        If e.Data.GetDataPresent(System.Windows.Forms.DataFormats.FileDrop) Then
+            For Each strDrop As String In CType(e.Data.GetData(System.Windows.Forms.DataFormats.FileDrop), String())
+                ' Mono gives "/" paths; the list holds "\" paths, as cmdAdd_Click makes them.
+                strDrop = Replace(strDrop, "/", "\")
+                If Mid(strDrop, InStrRev(strDrop, "\") + 1) <> "MAIN_TEXT.txt" Then
+                    lstFile.Items.Add(strDrop)
+                End If
+            Next
         '文字列がドロップされた場合
-        If e.Data.GetDataPresent(GetType(String)) Then
+        ElseIf e.Data.GetDataPresent(GetType(String)) Then
             Dim lstTemp As ListBox = CType(sender, ListBox)
-            Dim str As String = CStr(e.Data.GetData(GetType(String)))
+            Dim str As String = Replace(CStr(e.Data.GetData(GetType(String))), "/", "\")
+            '禁止されているファイル名である場合
+            If Mid(str, InStrRev(str, "\") + 1) = "MAIN_TEXT.txt" Then
+                MsgBox("システムで予約されているファイル名です。" & vbCrLf & "ファイル名を変更して再度指定してください。", MsgBoxStyle.Information, "緊急時報告入力　メール送信")
+                Exit Sub
+            End If
             'ListBoxに文字列を追加
             lstTemp.Items.Add(str)
         End If
