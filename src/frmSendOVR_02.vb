@@ -160,11 +160,11 @@ ErrorHandle:
             strFolderPath = strFolderPath & "\WorkSpace" & Now.ToString("_yyMMddHHmmss")
         End If
 
-        p_strWorkSpace = strFolderPath
-
         ' MkDir raises an error if the folder already exists, which happens when two runs start in
         ' the same second. The handler then returns the error text.
         MkDir(strFolderPath)
+
+        p_strWorkSpace = strFolderPath
 
         FncCrtWorkSpace = True
         Exit Function
@@ -175,9 +175,9 @@ ErrorHandle:
     End Function
 
     Private Sub lstFile_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstFile.DragEnter
-        ' Only text data is accepted. A dropped string is added as it is, with no existence,
-        ' duplicate or reserved-name check here. Existence is checked later by FncFrmChk.
-        If e.Data.GetDataPresent(GetType(String)) Then
+        ' Text and dropped files are accepted. A dropped name is added with no existence or
+        ' duplicate check here; existence is checked later by FncFrmChk.
+        If e.Data.GetDataPresent(GetType(String)) OrElse e.Data.GetDataPresent(DataFormats.FileDrop) Then
             'ﾄﾞﾛｯﾌﾟ操作許可
             e.Effect = DragDropEffects.Copy
         Else
@@ -187,11 +187,21 @@ ErrorHandle:
     End Sub
 
     Private Sub lstFile_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstFile.DragDrop
-        If e.Data.GetDataPresent(GetType(String)) Then
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then
+            For Each strTemp As String In CType(e.Data.GetData(DataFormats.FileDrop), String())
+                ' Mono gives "/" paths; the list holds "\" paths, as cmdAdd_Click makes them.
+                strTemp = Replace(strTemp, "/", "\")
+                If Mid(strTemp, InStrRev(strTemp, "\") + 1) <> "MAIN_TEXT.txt" Then lstFile.Items.Add(strTemp)
+            Next
+        ElseIf e.Data.GetDataPresent(GetType(String)) Then
             '受け取るｵﾌﾞｼﾞｪｸﾄ
             Dim objDragDrop As System.Windows.Forms.ListBox = CType(sender, System.Windows.Forms.ListBox)
             'Dragされたﾃﾞｰﾀ
-            Dim strTemp As String = CStr(e.Data.GetData(GetType(String)))
+            Dim strTemp As String = Replace(CStr(e.Data.GetData(GetType(String))), "/", "\")
+            If Mid(strTemp, InStrRev(strTemp, "\") + 1) = "MAIN_TEXT.txt" Then
+                MsgBox("システムで予約されているファイル名です。" & vbCrLf & "ファイル名を変更して再度指定してください。", MsgBoxStyle.Information, "緊急時報告入力　ファイル圧縮")
+                Exit Sub
+            End If
             'ListBoxへの追加
             objDragDrop.Items.Add(strTemp)
         End If
@@ -513,7 +523,7 @@ ErrorHandle:
 
         blnResult = FncCrtWorkSpace(strErrMsg)
         If blnResult <> True Then
-            ' Any partial workspace is removed before the message is shown.
+            ' p_strWorkSpace is set only after MkDir, so no other run's folder is removed here.
             blnResult = FncDeleteFolder(p_strWorkSpace, "")
             Me.Cursor = System.Windows.Forms.Cursors.Default
             MsgBox(strErrMsg, MsgBoxStyle.Exclamation, "緊急時報告入力　ファイル圧縮")
@@ -574,6 +584,13 @@ ErrorHandle:
         End If
         '作成ﾌｧｲﾙ移動・作成ﾌｫﾙﾀﾞ削除
         blnResult = FncMoveFile2(strErrMsg)
+        If blnResult <> True Then
+            FncErrLog(strErrMsg, "FncMoveFile2")
+            blnResult = FncDeleteFolder(p_strWorkSpace, "")
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+            MsgBox(strErrMsg, MsgBoxStyle.Exclamation, "緊急時報告入力　ファイル圧縮")
+            Exit Sub
+        End If
         ' The workspace is deleted after the copy, so only the copy in the configured folder
         ' remains.
         blnResult = FncDeleteFolder(p_strWorkSpace, "")
