@@ -266,8 +266,8 @@ Partial Class frmStart
     End Sub
     ''' <summary>
     ''' Returns True only when the file was written. It returns False if the final report file
-    ''' already exists in either mode, or if any file error jumps to ErrorHandler; neither case
-    ''' shows a message.
+    ''' already exists in either mode, or if any file error jumps to ErrorHandler; only a file
+    ''' error in zero mode shows a message.
     ''' </summary>
     Private Function WriteHead(ByRef pHead As gHead, Optional ByRef Zero As Boolean = False) As Boolean
         Dim oFileName As String
@@ -302,5 +302,9 @@ Partial Class frmStart
         End If
         Exit Function
 ErrorHandler:
+        FileClose(1)
+        If Zero Then
+            MsgBox(oFileName & "の作成に失敗しました。" & vbCrLf & Err.Description, MsgBoxStyle.Critical)
+        End If
     End Function
 End Class
