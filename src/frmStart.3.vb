@@ -145,8 +145,9 @@ Partial Friend Class frmStart
 		m_strIniPath = GetIniPath
 		' Writes the default settings file only when none exists, so values already saved are
 		' never overwritten here.
-		If Dir(m_strIniPath) = "" Then
-			FncEntryIni()
+		Static bEntryFailed As Boolean
+		If Dir(m_strIniPath) = "" AndAlso Not bEntryFailed Then
+			bEntryFailed = Not FncEntryIni()
 		End If
 		' Checked again because FncEntryIni can fail. Without a file, neither sending screen can
 		' be opened.
