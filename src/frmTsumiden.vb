@@ -107,6 +107,7 @@ Partial Friend Class frmTsumiden
                 If KeyCode = System.Windows.Forms.Keys.S Then
                     ' Ctrl+S saves only while the update button is enabled. Ctrl+Q always closes.
                     If Command1.Enabled = True Then
+                        GRDHEAD.Focus()
                         CheckItem()
                         KeyCode = 0
                         ' The key stops here: Mono's grid begins an edit on Ctrl+S, which on the new row adds a blank row.
@@ -138,7 +139,12 @@ Partial Friend Class frmTsumiden
             End If
         End If
 
-        ' The steps below, from here to QuitExec, run whether or not the close is cancelled.
+        If Cancel Then
+            eventArgs.Cancel = Cancel
+            Exit Sub
+        End If
+
+        ' The steps below, from here to QuitExec, run only when the close goes ahead.
         If Command1.Enabled Then
             ' Me.Tag passes through a String and is written back after the call.
             strTmp = Me.Tag
@@ -421,7 +427,7 @@ Partial Friend Class frmTsumiden
         i = FreeFile()
         FileOpen(i, strErrLck, OpenMode.Input)
 
-        Do Until EOF(1)
+        Do Until EOF(i)
 
             honsuu = honsuu + 1
 
@@ -483,7 +489,7 @@ Partial Friend Class frmTsumiden
                         'エラーの場所へカーソル移動
                         If gCommand Then
                             With GRDTSUMIDEN1
-                                If gRow = FenreraCnvNam.V_Code And gCol = f31(FenreraCnvNam.H_Code) Then
+                                If gRow = FenreraCnvNam.V_Code AndAlso FenreraCnvNam.H_Code >= 1 AndAlso gCol = f31(FenreraCnvNam.H_Code - 1) Then
                                     If Temp(8) = "0" Then
                                         .Item(gCol, gRow).Style.BackColor = ERRBKCOLOR
                                         ' intLck is a Short, so True is stored as -1. Any nonzero
@@ -520,7 +526,7 @@ Partial Friend Class frmTsumiden
 
                         ' strWork keeps the message for the cell named on the command line so it
                         ' can be shown alone afterwards.
-                        If gRow = FenreraCnvNam.V_Code And gCol = (FenreraCnvNam.H_Code - 1) Then
+                        If gRow = FenreraCnvNam.V_Code AndAlso FenreraCnvNam.H_Code >= 1 AndAlso gCol = f31(FenreraCnvNam.H_Code - 1) Then
                             strWork = JushinDate
                         End If
                     End If
@@ -670,6 +676,9 @@ Partial Friend Class frmTsumiden
 ' Any runtime error in this method ends here and is reported as a possibly damaged header, along
 ' with the command line.
 Err_:
+        If i > 0 Then FileClose(i)
+        mblnUpdate = False
+
         strTmp = "エラーが発生しました" & vbCrLf
         strTmp = strTmp & "報告データ内のヘッダ部が破損している可能性があります" & vbCrLf
         strTmp = strTmp & "コマンドライン = " & gStrCommand
@@ -804,7 +813,7 @@ Err_:
                 For i As Integer = 0 To GRDTSUMIDEN1.Columns.Count - 1
                     GRDTSUMIDEN1.Item(i, 0).Value = ""
                 Next
-            Else
+            ElseIf Not GRDTSUMIDEN1.Rows(GRDTSUMIDEN1.CurrentCell.RowIndex).IsNewRow Then
                 GRDTSUMIDEN1.Rows.Remove(GRDTSUMIDEN1.Rows(GRDTSUMIDEN1.CurrentCell.RowIndex))
             End If
 
