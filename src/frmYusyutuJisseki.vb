@@ -72,6 +72,7 @@ Friend Class frmYusyutuJisseki
                 ' Ctrl+S follows the update button's state, so it does nothing while saving is
                 ' disabled.
                 If Command1.Enabled = False Then Exit Sub
+                GRDHEAD.Focus()
                 Call CheckItem()
                 KeyCode = 0
                 ' The key stops here: Mono's grid begins an edit on Ctrl+S, which on the new row adds a blank row.
@@ -89,6 +90,8 @@ Friend Class frmYusyutuJisseki
                 Cancel = False
             Else
                 Cancel = True
+                eventArgs.Cancel = True
+                Exit Sub
             End If
         End If
         Call HaitaOut(Me.Tag)
@@ -378,7 +381,7 @@ Next ctl
             ' Lines of the result file are COMPLETE (the end marker), HEADER-ERROR, or comma
             ' fields: [1] receive date, [3] data type, [6] vertical code, [7] horizontal code, [8]
             ' "0" for an error and anything else for a warning, [9] message.
-            Do Until EOF(1)
+            Do Until EOF(fileno)
                 ' r counts every line read, including COMPLETE. r = 1 afterwards means COMPLETE
                 ' was the first line, so nothing was reported.
                 r = r + 1
@@ -462,13 +465,13 @@ Next ctl
                             If gCommand Then
                                 If (gRow = Err.V_Code) And (gCol = Err.H_Code) Then
                                     If tmpline(8) = "0" Then                        ' Upd 2018/03/21
-                                        grd.Item(gCol, gRow).Style.BackColor = ERRBKCOLOR ' エラー                ' Add 2018/03/21
+                                        grd.Item(Col, MYu).Style.BackColor = ERRBKCOLOR ' エラー                ' Add 2018/03/21
                                         errBaifu = True
                                     Else
                                         ' An error color is never replaced by a warning color, so
                                         ' a cell with both an error and a warning stays marked as
                                         ' an error.
-                                        If grd.Item(gCol, gRow).Style.BackColor <> ERRBKCOLOR Then grd.Item(gCol, gRow).Style.BackColor = WNGBKCOLOR ' 警告
+                                        If grd.Item(Col, MYu).Style.BackColor <> ERRBKCOLOR Then grd.Item(Col, MYu).Style.BackColor = WNGBKCOLOR ' 警告
                                     End If
                                 End If
                             Else
@@ -498,6 +501,7 @@ Next ctl
                 End If
             Loop
             FileClose(fileno)
+            fileno = 0
             mblnUpdate = False
         End If
         ' This is also reached when no result file was produced, because comp stays False.
@@ -599,6 +603,7 @@ labelSkip:
 Exit Function
 ' Any runtime error in this function ends here, including a result line with too few comma fields.
 JumpEnd:
+        If fileno > 0 Then FileClose(fileno)
         txtBuf = "エラーが発生しました" & vbCrLf & "報告データ内のヘッダ部が破損している可能性があります" & vbCrLf & "コマンドライン = " & gStrCommand ' 2016/11/09
         Call SetMsgBox(txtBuf, vbCritical, Me.Text)                                                                                        ' 2016/11/09
 
@@ -740,7 +745,7 @@ JumpEnd:
                 For i As Integer = 0 To GRD.Columns.Count - 1
                     GRD.Item(i, 0).Value = ""
                 Next
-            Else
+            ElseIf Not GRD.Rows.Item(GRD.CurrentCell.RowIndex).IsNewRow Then
                 GRD.Rows.Remove(GRD.Rows.Item(GRD.CurrentCell.RowIndex))
             End If                                   ' ※追加※ 03/03/27
             GRD.Focus()
