@@ -563,7 +563,7 @@ Module mdlFenreraCvName
                         mStr_HorizontalName = "輸出先ｺｰﾄﾞ"
                         Select Case SubPatternCode
                             Case 0, 1
-                                mStr_HorizontalName = "輸出量"
+                                mStr_HorizontalName = "輸出先ｺｰﾄﾞ"
                             Case 2
                                 mStr_HorizontalName = ""
                         End Select
