@@ -202,7 +202,7 @@ NoHead:
 
     Private Sub GRD51FRMT_Kigyo(ByRef GRD As DataGridView)
         If GRD.Rows.Count <= 10 Then Exit Sub
-        For i As Integer = 3 To 16
+        For i As Integer = 3 To Math.Min(16, GRD.Rows.Count - 1)
             With GRD
                 Select Case i
                     ' Rows 14 and 15 keep their column 10 value.
