@@ -45,6 +45,7 @@ Partial Module modMain
             VB6.ShowForm(frmWait, 0, frmMain)
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
             tmpobj = CreateObject("Excel.Application") 'Excel用オブジェクト
+            On Error GoTo ERROR_EXIT
             tmpobj.Application.Visible = False
             ' With alerts off, SaveAs replaces an existing file without Excel asking. The
             ' overwrite was already confirmed in the dialog above.
@@ -70,7 +71,8 @@ Partial Module modMain
             On Error GoTo 0
             ' From here on every error is skipped and the next statement runs. Shapes without a
             ' text frame fail on TextFrame and are passed over. ERROR_EXIT is therefore reached
-            ' only by failures while stamping the first sheet's dates.
+            ' only by failures while opening the template, stamping the first sheet's dates,
+            ' or saving.
             On Error Resume Next
             Dim curCtl As Object
             For Each curCtl In tmpobj.worksheets(X1).Shapes
@@ -232,11 +234,14 @@ Partial Module modMain
 
             tmpobj.worksheets(X1).cells(1, 1).Select()
 
+            On Error GoTo ERROR_EXIT
             tmpobj.ActiveWorkbook.SaveAs(setfilename.FileName)
 
         End If
+        GoTo EndProcess
 
 ERROR_EXIT:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "個票企業集計ファイルの保存")
 EndProcess:
         ' fg is set only when Excel was started, so this cleanup runs for cancel, error and
         ' success alike without touching a missing object.
