@@ -22,6 +22,7 @@ Partial Module modMain
         Dim openflag As Boolean                 'ファイルを開く
 
         openflag = False
+        MAKE_EXCEL_4 = False
         'コモンダイアログの設定
         cmdDlg = New cCommonDlg
         With cmdDlg
@@ -52,6 +53,7 @@ Partial Module modMain
             System.Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
 
             excel_data_file = CreateObject("Excel.Application")
+            On Error GoTo GET_EXIT_4
             excel_data_file.Application.Visible = False
             ' SaveAs then overwrites an existing file without asking; the user already confirmed
             ' the overwrite in the dialog step.
@@ -77,7 +79,7 @@ Partial Module modMain
             excel_data_file.worksheets(shtNameCnt).cells(45, 1).Value = VB6.Format(Now, "(GGG E年 MM月 DD日作成)")  '作成日付
 
             On Error GoTo 0
-            ' From here every error is ignored, through SaveAs. A shape whose text cannot be read
+            ' From here every error is ignored until SaveAs. A shape whose text cannot be read
             ' is skipped and the loop goes on.
             On Error Resume Next
 
@@ -119,7 +121,9 @@ Partial Module modMain
             ' Select A1 before saving so the selection is stored at the top-left.
             excel_data_file.worksheets(shtNameCnt).cells(1, 1).Select()
 
+            On Error GoTo GET_EXIT_4
             excel_data_file.ActiveWorkbook.SaveAs(cmdDlg.FileName)
+            MAKE_EXCEL_4 = True
 
         End If
 
@@ -131,6 +135,9 @@ GET_EXIT_4:
             excel_data_file.Application.Quit()
             excel_data_file = Nothing
             cmdDlg = Nothing
+            If Not CBool(MAKE_EXCEL_4) Then
+                MsgBox("個票企業集計ファイルを出力できませんでした。", MsgBoxStyle.Critical, "個票企業集計ファイルの保存")
+            End If
         End If
 
     End Function
