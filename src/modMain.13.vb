@@ -123,12 +123,12 @@ Partial Module modMain
         Dim fs As System.IO.FileInfo() = di.GetFiles(fileWildcards)
 
         Dim f As System.IO.FileInfo
-        ' GetFiles searches only the top level of dirPath. The test is a case-sensitive substring
-        ' check on the name alone, so an empty pattern matches every file and no match gives an
-        ' empty array.
+        ' GetFiles searches only the top level of dirPath. The test is a substring check on the
+        ' name alone, case-sensitive unless ignoreCase is set, so an empty pattern matches every
+        ' file and no match gives an empty array.
         For Each f In fs
             'ファイル名にpatternが含まれるか調べる
-            If f.Name.Contains(pattern) Then
+            If Regex.IsMatch(f.Name, Regex.Escape(pattern), ro) Then
                 '含まれていれば、ファイル名を追加する
                 foundFiles.Add(f.Name)
             End If
@@ -156,7 +156,9 @@ Partial Module modMain
             'すべてのテキストを一気に読み込む
             fileTexts = sr.ReadToEnd()
         Finally
-            sr.Close()
+            If sr IsNot Nothing Then
+                sr.Close()
+            End If
         End Try
 
         '正規表現で調べる
