@@ -168,7 +168,7 @@ E_Exit:
             Exit Sub
         End If
 
-        For i = 3 To 16
+        For i = 3 To Math.Min(16, GRD.Rows.Count - 1)
             With GRD
                 Select Case i
                     Case 14, 15
@@ -259,6 +259,8 @@ E_Exit:
             End If
         End If
 
+        On Error GoTo ErrorHandler
+
         r1 = FreeFile()
         FileOpen(r1, sFile, OpenMode.Input)
 
@@ -309,7 +311,8 @@ E_Exit:
                                 GRD.Item(1, c).Value = lHead(j)
 
                             Case Is > GRD.Columns.Count
-                                Stop
+                                '列数を超える項目は読み飛ばす
+                                Exit For
                             Case Is <= GRD.Columns.Count - 1
                                 Select Case j
                                     Case 6
@@ -343,6 +346,8 @@ E_Exit:
             Next
         Loop
         FileClose(r1)
+
+        On Error GoTo 0
         Call SetHead(frm.GRDHEAD, sCsv, sYmd, sData, pHead, 11)
         frm.GRDTSUMIDEN1.Select()
 
@@ -376,6 +381,14 @@ E_Exit:
         frm.Show()
 
         FOpen30 = bRtn
+
+        Exit Function
+
+ErrorHandler:
+
+        FileClose(r1)
+        frm.Close()
+        MsgBox("ファイルの読み込みに失敗しました", MsgBoxStyle.Critical)
 
     End Function
 End Module
