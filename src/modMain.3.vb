@@ -88,6 +88,8 @@ Partial Module modMain
         ' The form is shown before the file is read, so rows appear as they load.
         objFrm.Show()
 
+        On Error GoTo ErrorHandler
+
         Dim fno As Integer = FreeFile()
         FileOpen(fno, sPath, OpenMode.Input)
         c = 0
@@ -98,8 +100,8 @@ Partial Module modMain
             ' one string and is split here.
             Dim buf() As String = Split(rec, vbLf)
             For idx = 0 To UBound(buf)
-                ' An empty piece stops the rest of this read line, not the file.
-                If Len(buf(idx)) <= 0 Then Exit For
+                ' An empty piece is skipped; the remaining pieces of this read line are still read.
+                If Len(buf(idx)) <= 0 Then Continue For
                 f = Split(buf(idx), ",")
                 ' c counts records across the whole file, so only the first record fills the
                 ' header grid.
@@ -193,6 +195,8 @@ Partial Module modMain
             Next
         End While
         FileClose(fno)
+
+        On Error GoTo 0
         GrdAlignment(objFrm.mType, objFrm.GRDTSUMIDEN1)
         SetHead(objFrm.GRDHEAD, colname, sYmd, fHead, pHead, 11)
 
@@ -221,6 +225,14 @@ Partial Module modMain
 
         Call MoveFrm(objFrm)
         objFrm.Show()
+
+        Exit Function
+
+ErrorHandler:
+
+        FileClose(fno)
+        objFrm.Close()
+        MsgBox("ファイルの読み込みに失敗しました", MsgBoxStyle.Critical)
 
     End Function
 
@@ -272,6 +284,8 @@ Partial Module modMain
                 sPath = pHead.sFolda & "\" & pHead.sBFile
             End If
         End If
+
+        On Error GoTo ErrorHandler
 
         Dim fno As Integer = FreeFile()
         FileOpen(fno, sPath, OpenMode.Input)
@@ -367,6 +381,8 @@ Partial Module modMain
             Next
         End While
         FileClose(fno)
+
+        On Error GoTo 0
         ' Written back through ByRef so that SetHead and the caller see the type taken from the
         ' header.
         pHead.sSyubetsu = objFrm.mType
@@ -398,6 +414,14 @@ Partial Module modMain
         End If
         Call MoveFrm(objFrm)
         objFrm.Show()
+
+        Exit Function
+
+ErrorHandler:
+
+        FileClose(fno)
+        objFrm.Close()
+        MsgBox("ファイルの読み込みに失敗しました", MsgBoxStyle.Critical)
 
     End Function
 
