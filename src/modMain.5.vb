@@ -34,6 +34,7 @@ Partial Module modMain
         Dim sort_Renamed As SortObject
 
         Dim lineCnt As Integer
+        Dim sortCnt As Integer
         Dim strLine_Renamed As String
         Dim hiduke As String
         Dim i_file As Integer
@@ -57,6 +58,8 @@ Partial Module modMain
         frmS1.mType = pHead.sSyubetsu
         frmS1.Show()
         sort_Renamed = New SortObject
+
+        On Error GoTo ErrorHandler
 
         i_file = FreeFile
 
@@ -102,8 +105,8 @@ Partial Module modMain
                                 '重複チェック
                                 If sort_Renamed.Exist(Headers(4)) = 0 Then
                                     '重複なし
-                                    Call sort_Renamed.Add(VB6.Format(lineCnt, "000"), Headers(4))
-                                    lineCnt = lineCnt + 1
+                                    Call sort_Renamed.Add(VB6.Format(sortCnt, "000"), Headers(4))
+                                    sortCnt = sortCnt + 1
                                 End If
                             End With
 
@@ -154,6 +157,8 @@ Partial Module modMain
             Next
         Loop
         FileClose(i_file)
+
+        On Error GoTo 0
 
         With frmS1.GRDSYORI1
 
@@ -350,6 +355,14 @@ SelectGrid:
         ' The form was shown before loading; once filled it is positioned and shown again.
         MoveFrm(frmS1)
         frmS1.Show()
+
+        Exit Function
+
+ErrorHandler:
+
+        FileClose(i_file)
+        frmS1.Close()
+        MsgBox("ファイルの読み込みに失敗しました", MsgBoxStyle.Critical)
 
     End Function
 #End Region
