@@ -64,6 +64,8 @@ Partial Module modMain
 
         fno = FreeFile()
 
+        On Error GoTo ErrorHandler
+
         '   入力ファイルのオープン
         FileOpen(fno, mFile, OpenMode.Input, OpenAccess.Default, OpenShare.Default)
 
@@ -150,7 +152,7 @@ Partial Module modMain
 
                                             Case Is > 3
 
-                                                If i - 4 < .Columns.Count Then
+                                                If i - 3 < .Columns.Count Then
                                                     'change 2014/04/26
                                                     frmX.GRDSEIYUJO1.Item(i - 3, iX).Value = sArr(i)
                                                     '--------------------------------------------
@@ -190,6 +192,8 @@ Partial Module modMain
         '   入力ファイルのクローズ
         FileClose(fno)
 
+        On Error GoTo 0
+
         ' This overwrites the caller's sSyubetsu with the form type, which is "37" when the header
         ' left it empty.
         pHead.sSyubetsu = frmX.mType
@@ -223,6 +227,14 @@ Partial Module modMain
         Call MoveFrm(frmX)
         frmX.Show()
         frmX.drowSum()
+        Exit Function
+
+ErrorHandler:
+
+        FileClose(fno)
+        frmX.Close()
+        MsgBox("ファイルの読み込みに失敗しました", MsgBoxStyle.Critical)
+
     End Function
 
     '変数名：InsertDB
@@ -428,13 +440,19 @@ ErrorHandler:
                 GoTo ErrorHandler
         End Select
 
+        On Error GoTo CopyError
         FileCopy(tmpFile, "F:" & "\" & sFile)
+        On Error GoTo 0
 
         Status("ネットワーク切断中")
         ' True forces the disconnect even if files on F: are still open.
         pGetErr(WNetCancelConnection2("F:", 0, True))
         Status("更新が完了しました")
         Return True
+
+CopyError:
+
+        pGetErr(WNetCancelConnection2("F:", 0, True))
 
 ErrorHandler:
 
