@@ -203,7 +203,7 @@ Partial Module modMain
                         mIni.Key = "Col" & c
                         ' A missing or zero width leaves the grid's column width as it is.
                         If Null2((mIni.Value)) > 0 Then
-                            a.ColWidth(c) = Null2((mIni.Value))
+                            a.Columns(c).Width = CInt(TwipsToPixelsX(Null2((mIni.Value))))
                         End If
                     Next
             End Select
@@ -273,6 +273,7 @@ Partial Module modMain
         FileOpen(h, GetTempPath() & "\tmp" & Left(dat(7), 2) & ".csv", OpenMode.Input)
         Linea = LineInput(h)
         FileClose(h)
+        h = 0
 
         'Separate String
         cadAux = Split(Linea, ",")
@@ -305,6 +306,7 @@ Partial Module modMain
         NewFormatData = sAux
         Exit Function
 Last:
+        If h <> 0 Then FileClose(h)
         Exit Function
     End Function
 
