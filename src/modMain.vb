@@ -47,7 +47,7 @@ Partial Module modMain
 	Public WNGBKCOLOR As System.Drawing.Color = System.Drawing.ColorTranslator.FromWin32(&HFFC0C0)
 	Public GRDFORECOLOR As System.Drawing.Color = System.Drawing.ColorTranslator.FromWin32(&H8000000F)
 
-	Private Declare Function SendTBMessage Lib "user32" Alias "SendMessageA" (ByVal hWnd As Integer, ByVal wMsg As Integer, ByVal wParam As Short, ByVal lParam As Object) As Integer
+	Private Declare Function SendTBMessage Lib "user32" Alias "SendMessageA" (ByVal hWnd As Integer, ByVal wMsg As Integer, ByVal wParam As Short, ByVal lParam As Integer) As Integer
 	'** Function`    GetUserName
 	'** Purpose`     ログオン中のユーザ名を返す
 	'** Parameters`
@@ -207,10 +207,9 @@ L0:
 		With pGrid
 			.SelectionMode = DataGridViewSelectionMode.FullRowSelect
 		End With
-		' A grid whose name ends in "1" resizes its parent, and that parent must be a DataGridView
-		' or CType throws InvalidCastException.
+		' A grid whose name ends in "1" resizes its parent control.
 		If Right(pGrid.Name, 1) = "1" Then
-			With CType(pGrid.Parent, DataGridView)
+			With pGrid.Parent
 				.Height = 1560
 			End With
 			
@@ -324,11 +323,11 @@ L0:
 		
 		Dim intIdx As Integer
 		
-		' Only entries with Kbn_Renamed = 0 are compared. The first match wins, and Nothing is
-		' returned when no entry matches.
+		' Only entries of the kind that Kbn names ("SEY" for e_SEY) are compared. The first match
+		' wins, and Nothing is returned when no entry matches.
 		For intIdx = 0 To cntHanyo - 1
-			Select Case mHanyo(intIdx).Kbn_Renamed
-				Case 0
+			Select Case mHanyo(intIdx).Kbn_Renamed.ToString()
+				Case "e_" & Kbn
 					If strCode = mHanyo(intIdx).code Then
 						GetHanyo = mHanyo(intIdx).Name
 						Exit For
