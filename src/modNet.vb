@@ -43,7 +43,7 @@ Module modNet
         Public Const RESOURCETYPE_ANY As Integer = &H0
         Public Const RESOURCETYPE_DISK As Integer = &H1
         Public Const RESOURCETYPE_PRINT As Integer = &H2
-        Public Const RESOURCETYPE_UNKNOWN As Integer = &HFFFF
+        Public Const RESOURCETYPE_UNKNOWN As Integer = &HFFFFFFFF
 
         '  The RESOURCEUSAGE flags describe how a given net resource
         '  can be used.
@@ -53,7 +53,7 @@ Module modNet
         Public Const RESOURCEUSAGE_NOLOCALDEVICE As Integer = &H4
         Public Const RESOURCEUSAGE_SIBLING As Integer = &H8
         Public Const RESOURCEUSAGE_ATTACHED As Integer = &H10
-        Public Const RESOURCEUSAGE_ALL As Boolean = (RESOURCEUSAGE_CONNECTABLE Or RESOURCEUSAGE_CONTAINER Or RESOURCEUSAGE_ATTACHED)
+        Public Const RESOURCEUSAGE_ALL As Integer = (RESOURCEUSAGE_CONNECTABLE Or RESOURCEUSAGE_CONTAINER Or RESOURCEUSAGE_ATTACHED)
         ''' <summary>
         ''' &amp;H80000000 is an Integer literal, so its value is negative (-2147483648).
         ''' </summary>
