@@ -79,6 +79,7 @@ Friend Class frmYunyuJisseki
                     ' Ctrl+S follows the same rule as the update button and does nothing while it
                     ' is disabled.
                     If Command1.Enabled = False Then Exit Sub
+                    GRDHEAD.Focus()
                     Call CheckItem()
                     KeyCode = 0
                     ' The key stops here: Mono's grid begins an edit on Ctrl+S, which on the new row adds a blank row.
@@ -98,7 +99,8 @@ Friend Class frmYunyuJisseki
             If MsgBox("画面内は編集されていますが、破棄して終了しますか?", MsgBoxStyle.YesNo + MsgBoxStyle.Critical) = MsgBoxResult.Yes Then
                 Cancel = False
             Else
-                Cancel = True
+                eventArgs.Cancel = True
+                Exit Sub
             End If
         End If
         ' HaitaOut is called only while the update button is enabled.
@@ -403,7 +405,7 @@ Friend Class frmYunyuJisseki
             i = 0
             FileNo = FreeFile()
             FileOpen(FileNo, strBuf, OpenMode.Input)
-            Do While EOF(1) = False
+            Do While EOF(FileNo) = False
                 i = i + 1
                 strBuf = LineInput(FileNo)
                 ' CompFlg is set only when a COMPLETE line is read. Reaching the end of the file
@@ -496,10 +498,10 @@ Friend Class frmYunyuJisseki
                             If gCommand = True Then
                                 If gRow = tmpCnv.V_Code And gCol = tmpCnv.H_Code Then
                                     If strWk(8) = "0" Then
-                                        tmpGRD(gCol, gRow).Style.BackColor = ERRBKCOLOR
+                                        tmpGRD(intKigoCD, tmpRow).Style.BackColor = ERRBKCOLOR
                                         ErrFlg = True
                                     Else
-                                        If tmpGRD(gCol, gRow).Style.BackColor <> ERRBKCOLOR Then tmpGRD(gCol, gRow).Style.BackColor = WNGBKCOLOR
+                                        If tmpGRD(intKigoCD, tmpRow).Style.BackColor <> ERRBKCOLOR Then tmpGRD(intKigoCD, tmpRow).Style.BackColor = WNGBKCOLOR
                                     End If
                                 End If
                             Else
@@ -632,6 +634,10 @@ Friend Class frmYunyuJisseki
 
         Exit Function
 GoodbyeErr:
+        If mblnUpdate Then
+            FileClose(FileNo)
+            mblnUpdate = False
+        End If
         Call SetMsgBox("エラーが発生しました" & vbCrLf & "報告データ内のヘッダ部が破損している可能性があります" & vbCrLf & "コマンドライン = " & gStrCommand, MsgBoxStyle.Critical, Me.Text)
         Exit Function
 
@@ -769,7 +775,7 @@ GoodbyeErr:
                     For i As Integer = 0 To GRD.Columns.Count - 1
                         GRD(i, 0).Value = ""
                     Next i
-                Else
+                ElseIf Not GRD.Rows(GRD.CurrentCell.RowIndex).IsNewRow Then
                     GRD.Rows.Remove(GRD.Rows(GRD.CurrentCell.RowIndex))
                 End If
                 GRD.Focus()
