@@ -105,6 +105,7 @@ Friend Class frmZaikoJisseki
                 Case System.Windows.Forms.Keys.S
                     ' Ctrl+S saves only while the update button is enabled.
                     If Not Command1.Enabled Then Exit Sub
+                    GRDHEAD.Focus()
                     CheckItem()
                     KeyCode = 0
                     ' The key stops here: Mono's grid begins an edit on Ctrl+S, which on the new row adds a blank row.
@@ -122,12 +123,11 @@ Friend Class frmZaikoJisseki
             If MsgBox("画面内は編集されていますが、破棄して終了しますか?", MsgBoxStyle.Critical Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 Cancel = False
             Else
-                Cancel = True
+                eventArgs.Cancel = True
+                Exit Sub
             End If
         End If
 
-        ' These cleanup calls run before Cancel is applied, so they also run when the user chooses
-        ' to keep the form open.
         Call HaitaOut(Me.Tag)
         frmMain.SetErrMsg(Me, Nothing)
         Call SetFrmMove(Me)
@@ -675,7 +675,7 @@ Friend Class frmZaikoJisseki
             CsvCount = 0
             FreeF = FreeFile()
             FileOpen(FreeF, Win31Temp, OpenMode.Input)
-            Do While Not EOF(1)
+            Do While Not EOF(FreeF)
                 CsvCount = CsvCount + 1
                 CsvItem = LineInput(FreeF)
 
@@ -759,13 +759,13 @@ Friend Class frmZaikoJisseki
                                 ' the warning colour, but never over a cell already in the error
                                 ' colour, so an error outranks a warning whatever the line order.
                                 If CsvLine(8) = "0" Then
-                                    Target.Item(gCol, gRow).Style.BackColor = ERRBKCOLOR
+                                    Target.Item(i, lngCount).Style.BackColor = ERRBKCOLOR
                                     ' SetColorBlue is set only by errors, not warnings, and it
                                     ' chooses which save prompt follows.
                                     SetColorBlue = True
                                 Else
-                                    If Target.Item(gCol, gRow).Style.BackColor <> ERRBKCOLOR Then
-                                        Target.Item(gCol, gRow).Style.BackColor = WNGBKCOLOR
+                                    If Target.Item(i, lngCount).Style.BackColor <> ERRBKCOLOR Then
+                                        Target.Item(i, lngCount).Style.BackColor = WNGBKCOLOR
                                     End If
                                 End If
                             End If
@@ -927,6 +927,10 @@ Friend Class frmZaikoJisseki
         Exit Function
 ' Any runtime error in the check, such as a short result line, ends here and nothing is saved.
 ERR_Renamed:
+        If mblnUpdate Then
+            FileClose(FreeF)
+            mblnUpdate = False
+        End If
         strErr = "エラーが発生しました" & vbCrLf & "報告データ内のヘッダ部が破損している可能性があります" & vbCrLf & "コマンドライン = " & gStrCommand
         Call SetMsgBox(strErr, MsgBoxStyle.Critical, Me.Text)
     End Function
