@@ -284,7 +284,7 @@ Partial Class frmJisseki
         Me._Label3_1.BackColor = System.Drawing.SystemColors.Control
         Me._Label3_1.Cursor = System.Windows.Forms.Cursors.Default
         Me._Label3_1.ForeColor = System.Drawing.SystemColors.ControlText
-        Me._Label3_1.Location = New System.Drawing.Point(256, 150)
+        Me._Label3_1.Location = New System.Drawing.Point(256, 90)
         Me._Label3_1.Name = "_Label3_1"
         Me._Label3_1.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me._Label3_1.Size = New System.Drawing.Size(158, 12)
