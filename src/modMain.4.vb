@@ -45,6 +45,8 @@ Partial Module modMain
                 sFLNM = pHead.sFolda & "\" & pHead.sBFile
             End If
         End If
+        On Error GoTo ErrorHandler
+
         FileNum = FreeFile()
         FileOpen(FileNum, sFLNM, OpenMode.Input)
         Do Until EOF(FileNum)
@@ -151,6 +153,8 @@ Partial Module modMain
             Next
         Loop
         FileClose(FileNum)
+
+        On Error GoTo 0
         pHead.sSyubetsu = o.mType
         grd = o.GRDHEAD
         Call SetHead(grd, sline1, sYmd, cT1, pHead, 11)
@@ -182,6 +186,14 @@ Partial Module modMain
         End If
         Call MoveFrm(o)
         o.Show()
+        Exit Function
+
+ErrorHandler:
+
+        FileClose(FileNum)
+        o.Close()
+        MsgBox("ファイルの読み込みに失敗しました", MsgBoxStyle.Critical)
+
     End Function
 
 

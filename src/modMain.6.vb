@@ -57,6 +57,8 @@ Partial Module modMain
         End If
         ' Starts at -1 so the first stored entry lands at index 0.
         i351 = -1
+        On Error GoTo ErrorHandler
+
         fp = FreeFile()
         FileOpen(fp, f, OpenMode.Input)
         While Not EOF(fp)
@@ -174,6 +176,8 @@ Partial Module modMain
 ExitRead:
         FileClose(fp)
 
+        On Error GoTo 0
+
         ' A section absent from the file gets its tab text and Tag built from sYmd. When bNew is
         ' set, the tab text was already replaced in the header branch.
         If LenTrim(frmHead.GRDYUSOJO1.Tag) <= 0 Then
@@ -238,6 +242,14 @@ ExitRead:
         MoveFrm(frmHead)
         frmHead.drowSum()
 ExitPath:
+        Exit Function
+
+ErrorHandler:
+
+        FileClose(fp)
+        frmHead.Close()
+        MsgBox("ファイルの読み込みに失敗しました", MsgBoxStyle.Critical)
+
     End Function
 
     ''' <summary>
@@ -269,6 +281,8 @@ ExitPath:
             f = pHead.sFolda & "\" & pHead.sBFile
         End If
         i361 = -1
+        On Error GoTo ErrorHandler
+
         fp = FreeFile()
         FileOpen(fp, f, OpenMode.Input)
         While Not EOF(fp)
@@ -325,6 +339,8 @@ ExitPath:
 ExitRead:
         FileClose(fp)
 
+        On Error GoTo 0
+
         ' A tab absent from the file gets its Tag from the report date (前週末) or the week before (前々週末).
         If LenTrim(frmHead.GRDSEIYUJO1.Tag) <= 0 Then
             frmHead.GRDSEIYUJO1.Tag = "361," & VB6.Format(NzD(sYmd), "YYYY,MM,DD")
@@ -358,6 +374,14 @@ ExitRead:
         MoveFrm(frmHead)
         frmHead.drowSum()
 ExitPath:
+        Exit Function
+
+ErrorHandler:
+
+        FileClose(fp)
+        frmHead.Close()
+        MsgBox("ファイルの読み込みに失敗しました", MsgBoxStyle.Critical)
+
     End Function
 
 End Module
