@@ -593,99 +593,99 @@ ErrorHandler_Renamed:
     End Function
 
     ''' <summary>
-    ''' x carries the row index and Y the column index, in the order GRDTSUMIDEN1_MouseDown passes
-    ''' them. GRD.Item takes the column first, so GRD.Item(CInt(Y), CInt(x)) is the clicked cell.
+    ''' RowIndex and ColumnIndex are the cell that GRDTSUMIDEN1_MouseDown hit. GRD.Item takes the
+    ''' column first, so GRD.Item(CInt(ColumnIndex), CInt(RowIndex)) is the clicked cell.
     ''' </summary>
-    Private Sub GRD_MouseDown(ByRef Button As System.Windows.Forms.MouseButtons, ByRef x As Single, ByRef Y As Single, ByVal GRD As DataGridView)
+    Private Sub GRD_MouseDown(ByRef Button As System.Windows.Forms.MouseButtons, ByRef RowIndex As Single, ByRef ColumnIndex As Single, ByVal GRD As DataGridView)
         Dim tmp As String = ""
         Select Case Button
             Case System.Windows.Forms.MouseButtons.Right
-                If 0 > (x) Or 0 > (Y) Then Exit Sub
+                If 0 > (RowIndex) Or 0 > (ColumnIndex) Then Exit Sub
 
-                Select Case CInt(Y)
+                Select Case CInt(ColumnIndex)
                     Case 1
                         If mType = "301" Then
-                            tmp = GetCode(Kbn.e_genyu, GRD.Item(CInt(Y), CInt(x)).Value, "")
+                            tmp = GetCode(Kbn.e_genyu, GRD.Item(CInt(ColumnIndex), CInt(RowIndex)).Value, "")
                         Else
-                            tmp = GetCode(Kbn.e_SEY, GRD.Item(CInt(Y), CInt(x)).Value, "")
+                            tmp = GetCode(Kbn.e_SEY, GRD.Item(CInt(ColumnIndex), CInt(RowIndex)).Value, "")
                         End If
                     Case 7
                         '// 積出港
-                        tmp = GetCode(Kbn.e_tsumi, GRD.Item(CInt(Y), CInt(x)).Value, "")
+                        tmp = GetCode(Kbn.e_tsumi, GRD.Item(CInt(ColumnIndex), CInt(RowIndex)).Value, "")
                     Case 9
                         '// 船舶名称
-                        tmp = GetCode(Kbn.e_tanker, GRD.Item(CInt(Y), CInt(x)).Value, "")
+                        tmp = GetCode(Kbn.e_tanker, GRD.Item(CInt(ColumnIndex), CInt(RowIndex)).Value, "")
                     Case 11
                         '// 送主
-                        tmp = GetCode(Kbn.e_kyokyu, GRD.Item(CInt(Y), CInt(x)).Value, "")
+                        tmp = GetCode(Kbn.e_kyokyu, GRD.Item(CInt(ColumnIndex), CInt(RowIndex)).Value, "")
                     Case 13
                         '// 原供給者
-                        tmp = GetCode(Kbn.e_kyokyu, GRD.Item(CInt(Y), CInt(x)).Value, "")
+                        tmp = GetCode(Kbn.e_kyokyu, GRD.Item(CInt(ColumnIndex), CInt(RowIndex)).Value, "")
                     Case 18
                         '// 陸揚地
-                        tmp = GetCode(Kbn.e_kigyojigyosho, GRD.Item(CInt(Y), CInt(x)).Value, "")
+                        tmp = GetCode(Kbn.e_kigyojigyosho, GRD.Item(CInt(ColumnIndex), CInt(RowIndex)).Value, "")
 
                     ' The three date cells are joined and handed to GetDate. The split below
                     ' expects a 10-character result with one-character separators at positions 4
                     ' and 7.
                     Case 2, 3, 4
                         '// 船積完了予定日
-                        Dim BBB As String = GRD.Item(2, CInt(x)).Value & GRD.Item(3, CInt(x)).Value & GRD.Item(4, CInt(x)).Value
+                        Dim BBB As String = GRD.Item(2, CInt(RowIndex)).Value & GRD.Item(3, CInt(RowIndex)).Value & GRD.Item(4, CInt(RowIndex)).Value
                         BBB = NzD(BBB)
                         tmp = GetDate(BBB)
                     Case 14, 15, 16
                         '// 到着予定日
-                        Dim BBB As String = GRD.Item(14, CInt(x)).Value & GRD.Item(15, CInt(x)).Value & GRD.Item(16, CInt(x)).Value
+                        Dim BBB As String = GRD.Item(14, CInt(RowIndex)).Value & GRD.Item(15, CInt(RowIndex)).Value & GRD.Item(16, CInt(RowIndex)).Value
                         BBB = NzD(BBB)
                         tmp = GetDate(BBB)
                 End Select
 
                 If tmp <> vbNullString Then
                     ' A pick on the last row, the new-row placeholder, first adds a real row at
-                    ' index x. Its hidden last column is stamped with GetHead(GRDHEAD.Tag).
-                    If CInt(x) >= (GRD.Rows.Count - 1) Then
+                    ' index RowIndex. Its hidden last column is stamped with GetHead(GRDHEAD.Tag).
+                    If CInt(RowIndex) >= (GRD.Rows.Count - 1) Then
                         GRD.Rows.Add()
                         GRD.Item(GRD.Columns.Count - 1, GRD.Rows.Count - 2).Value = GetHead(GRDHEAD.Tag)
                     End If
-                    Select Case CInt(Y)
+                    Select Case CInt(ColumnIndex)
                         Case 1
                             '// コード
-                            GRD.Item(CInt(Y), CInt(x)).Value = tmp
+                            GRD.Item(CInt(ColumnIndex), CInt(RowIndex)).Value = tmp
                             If mType = "301" Then
                                 ' Each name column sits just left of its code column, so the name
-                                ' goes to column Y - 1; for the code in column 1 that is column 0.
-                                GRD.Item(0, CInt(x)).Value = GetName(tmp, Kbn.e_genyu, False)
+                                ' goes to column ColumnIndex - 1; for the code in column 1 that is column 0.
+                                GRD.Item(0, CInt(RowIndex)).Value = GetName(tmp, Kbn.e_genyu, False)
                             Else
-                                GRD.Item(0, CInt(x)).Value = GetName(tmp, Kbn.e_SEY, False)
+                                GRD.Item(0, CInt(RowIndex)).Value = GetName(tmp, Kbn.e_SEY, False)
                             End If
                         Case 7
                             '// 積出港
-                            GRD.Item(CInt(Y), CInt(x)).Value = tmp
-                            GRD.Item((CInt(Y) - 1), CInt(x)).Value = GetName(tmp, Kbn.e_tsumi, False)
+                            GRD.Item(CInt(ColumnIndex), CInt(RowIndex)).Value = tmp
+                            GRD.Item((CInt(ColumnIndex) - 1), CInt(RowIndex)).Value = GetName(tmp, Kbn.e_tsumi, False)
                         Case 9
                             '// 船舶名称
-                            GRD.Item(CInt(Y), CInt(x)).Value = tmp
-                            GRD.Item((CInt(Y) - 1), CInt(x)).Value = GetName(tmp, Kbn.e_tanker, False)
+                            GRD.Item(CInt(ColumnIndex), CInt(RowIndex)).Value = tmp
+                            GRD.Item((CInt(ColumnIndex) - 1), CInt(RowIndex)).Value = GetName(tmp, Kbn.e_tanker, False)
                         Case 11
                             '// 送主
-                            GRD.Item(CInt(Y), CInt(x)).Value = tmp
-                            GRD.Item((CInt(Y) - 1), CInt(x)).Value = GetName(tmp, Kbn.e_kyokyu, False)
+                            GRD.Item(CInt(ColumnIndex), CInt(RowIndex)).Value = tmp
+                            GRD.Item((CInt(ColumnIndex) - 1), CInt(RowIndex)).Value = GetName(tmp, Kbn.e_kyokyu, False)
                         Case 13
                             '// 原供給者
-                            GRD.Item(CInt(Y), CInt(x)).Value = tmp
-                            GRD.Item((CInt(Y) - 1), CInt(x)).Value = GetName(tmp, Kbn.e_kyokyu, False)
+                            GRD.Item(CInt(ColumnIndex), CInt(RowIndex)).Value = tmp
+                            GRD.Item((CInt(ColumnIndex) - 1), CInt(RowIndex)).Value = GetName(tmp, Kbn.e_kyokyu, False)
                         Case 18
                             '// 陸揚地
-                            GRD.Item(CInt(Y), CInt(x)).Value = tmp
-                            GRD.Item((CInt(Y) - 1), CInt(x)).Value = GetName(tmp, Kbn.e_kigyojigyosho, False)
+                            GRD.Item(CInt(ColumnIndex), CInt(RowIndex)).Value = tmp
+                            GRD.Item((CInt(ColumnIndex) - 1), CInt(RowIndex)).Value = GetName(tmp, Kbn.e_kigyojigyosho, False)
                         Case 2, 3, 4
-                            GRD.Item(2, CInt(x)).Value = tmp.Substring(0, 4)
-                            GRD.Item(3, CInt(x)).Value = tmp.Substring(5, 2)
-                            GRD.Item(4, CInt(x)).Value = tmp.Substring(8, 2)
+                            GRD.Item(2, CInt(RowIndex)).Value = tmp.Substring(0, 4)
+                            GRD.Item(3, CInt(RowIndex)).Value = tmp.Substring(5, 2)
+                            GRD.Item(4, CInt(RowIndex)).Value = tmp.Substring(8, 2)
                         Case 14, 15, 16
-                            GRD.Item(14, CInt(x)).Value = tmp.Substring(0, 4)
-                            GRD.Item(15, CInt(x)).Value = tmp.Substring(5, 2)
-                            GRD.Item(16, CInt(x)).Value = tmp.Substring(8, 2)
+                            GRD.Item(14, CInt(RowIndex)).Value = tmp.Substring(0, 4)
+                            GRD.Item(15, CInt(RowIndex)).Value = tmp.Substring(5, 2)
+                            GRD.Item(16, CInt(RowIndex)).Value = tmp.Substring(8, 2)
                     End Select
                     mblnEdit = True
                 End If
@@ -733,8 +733,7 @@ ErrorHandler_Renamed:
         Dim x As Integer = Control.MousePosition.X - grdScrOrigin.X + GRD.Left
         Dim Y As Integer = Control.MousePosition.Y - grdScrOrigin.Y + GRD.Top
         Dim tgt As DataGridView.HitTestInfo = GRD.HitTest(x, Y)
-        ' RowIndex goes into the x parameter and ColumnIndex into Y. Both are -1 when the click
-        ' misses the cells.
+        ' RowIndex and ColumnIndex are both -1 when the click misses the cells.
         GRD_MouseDown(e.Button, tgt.RowIndex, tgt.ColumnIndex, GRD)
     End Sub
 

@@ -977,42 +977,42 @@ INTEGRITY_CHK:
     End Sub
 
     ''' <summary>
-    ''' Despite the names, x receives the hit row index and Y the column index. Below, Row ends up
-    ''' holding the column and Col the block's first row.
+    ''' RowIndex and ColumnIndex are the hit cell. Below, Col holds the column and Row the block's
+    ''' first row.
     ''' </summary>
-    Private Sub GRD_MouseDown(ByRef Button As MouseButtons, ByRef x As Single, ByRef Y As Single, ByVal GRD As DataGridView)
+    Private Sub GRD_MouseDown(ByRef Button As MouseButtons, ByRef RowIndex As Single, ByRef ColumnIndex As Single, ByVal GRD As DataGridView)
         Dim KEY As String
         Dim rittouCD As String
         Dim Kbn As Kbn
 
-        ' X は行番号、Yは列番号、ただし最初の行は０
+        ' RowIndex は行番号、ColumnIndex は列番号、ただし最初の行は０
         Select Case Button
             Case MouseButtons.Left  ' left button 
 
             Case MouseButtons.Right  ' right button 
 
                 ' 不正な値の場合は無視
-                If x < 0 Or Y < 0 Then
+                If RowIndex < 0 Or ColumnIndex < 0 Then
                     ' HitTest gives -1 for clicks outside any cell, such as headers or empty
                     ' space.
                     Exit Sub
                 End If
 
                 ' 行番号と並び順の解析
-                Dim Col As Integer
                 Dim Row As Integer
-                Row = Y
-                ' Example: a right-click on row 6 gives Col 4, the first row of the second block.
-                Col = x - (x Mod 4)
+                Dim Col As Integer
+                Col = ColumnIndex
+                ' Example: a right-click on row 6 gives Row 4, the first row of the second block.
+                Row = RowIndex - (RowIndex Mod 4)
 
-                Select Case Row
+                Select Case Col
                     Case 1 ' 不可視列
 
                         ' PK_製油所ＣＤ入力チェック用
                         Kbn = Kbn.e_kigyojigyosho
 
                         ' 企業名称の取得
-                        With GRD(Row, Col)
+                        With GRD(Col, Row)
                             ' The indexer is (column, row), so this reads the code cell of the
                             ' block's first row.
                             rittouCD = GetCode(Kbn, .Value, gKigyoCD)
@@ -1023,11 +1023,11 @@ INTEGRITY_CHK:
 
                     ' 整合性のチェック（製油所コードの重複チェック）
                     '   自身以外のチェックにかえた */
-                    If Chofuku(rittouCD, Col) Then
+                    If Chofuku(rittouCD, Row) Then
                         Exit Sub
                     End If
 
-                    Select Case Row
+                    Select Case Col
                         Case 1 ' 不可視列
 
                             ' PK_製油所ＣＤ入力チェック用
@@ -1043,19 +1043,19 @@ INTEGRITY_CHK:
 
                             ' Code and name are written to all four rows so every row of the block
                             ' carries the same refinery.
-                            GRD(1, Col).Value = rittouCD
-                            GRD(Row - 1, Col).Value = KEY
-                            GRD(1, Col + 1).Value = rittouCD
-                            GRD(Row - 1, Col + 1).Value = KEY
-                            GRD(1, Col + 2).Value = rittouCD
-                            GRD(Row - 1, Col + 2).Value = KEY
-                            GRD(1, Col + 3).Value = rittouCD
-                            GRD(Row - 1, Col + 3).Value = KEY
+                            GRD(1, Row).Value = rittouCD
+                            GRD(Col - 1, Row).Value = KEY
+                            GRD(1, Row + 1).Value = rittouCD
+                            GRD(Col - 1, Row + 1).Value = KEY
+                            GRD(1, Row + 2).Value = rittouCD
+                            GRD(Col - 1, Row + 2).Value = KEY
+                            GRD(1, Row + 3).Value = rittouCD
+                            GRD(Col - 1, Row + 3).Value = KEY
 
                     End Select
 
                     'データの最終行を超えた場合のセット 2002/03/02 追加
-                    If Col + 4 >= GRD.Rows.Count - 1 Then
+                    If Row + 4 >= GRD.Rows.Count - 1 Then
                         ' Clicking in the last block appends a fresh empty block.
                         Call SetGrid(GRD.Rows.Count - 4)
                     End If
@@ -1195,7 +1195,6 @@ INTEGRITY_CHK:
         Dim ht As DataGridView.HitTestInfo = ths.HitTest(ColIdx, RowIdx)
         With ht
 
-            ' The hit row is passed as x and the column as Y.
             GRD_MouseDown(e.Button, .RowIndex, .ColumnIndex, ths)
 
         End With

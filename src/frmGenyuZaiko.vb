@@ -642,35 +642,34 @@ Friend Class frmGenyuZaiko
 	End Sub
 	
 	''' <summary>
-	''' The caller passes the row index as x and the column index as Y, so below R holds the column
-	''' and C holds the row.
+	''' RowIndex and ColumnIndex are the hit cell; below C holds the column and R the row.
 	''' </summary>
-	Private Sub MouseDown_Renamed(ByRef Button As System.Windows.Forms.MouseButtons, ByRef x As Single, ByRef Y As Single, ByRef GRD As DataGridView)
+	Private Sub MouseDown_Renamed(ByRef Button As System.Windows.Forms.MouseButtons, ByRef RowIndex As Single, ByRef ColumnIndex As Single, ByRef GRD As DataGridView)
 		Dim Cell As String
-		Dim C As Integer
 		Dim R As Integer
+		Dim C As Integer
 		
 		Select Case Button
 			Case System.Windows.Forms.MouseButtons.Left
 				
 			Case System.Windows.Forms.MouseButtons.Right
 				' A negative index comes from a hit on a header or outside the cells.
-				If x < 0 Or Y < 0 Then Exit Sub
+				If RowIndex < 0 Or ColumnIndex < 0 Then Exit Sub
                 GRD.Select()
 
-                R = CInt(Y) : C = CInt(x) : Cell = vbNullString
+                C = CInt(ColumnIndex) : R = CInt(RowIndex) : Cell = vbNullString
 
-                Select Case R
+                Select Case C
                     ' Column 1 holds the company/site code, and a right-click there opens the
                     ' lookup with the current value.
                     Case 1
                         '企業・事業所コード
-                        Cell = GetCode(Kbn.e_kigyojigyosho, GRD.Item(R, C).Value, gKigyoCD)
+                        Cell = GetCode(Kbn.e_kigyojigyosho, GRD.Item(C, R).Value, gKigyoCD)
                         If Cell <> vbNullString Then
                             ' A row is added only while the grid has fewer than 80 rows, and only
                             ' when the code lands in the last row.
                             If (GRD.Rows.Count < 80) Then
-                                If C >= GRD.Rows.Count - 1 Then
+                                If R >= GRD.Rows.Count - 1 Then
                                     GRD.Rows.Add()
                                 End If
                             End If
@@ -679,14 +678,14 @@ Friend Class frmGenyuZaiko
                             mblnEdit = True
                         End If
                         ' An empty lookup result clears both the code and the name.
-                        GRD.Item(R, C).Value = Cell
+                        GRD.Item(C, R).Value = Cell
 
-                        GRD.Item(R - 1, C).Value = GetName(Cell, Kbn.e_kigyojigyosho, True)
+                        GRD.Item(C - 1, R).Value = GetName(Cell, Kbn.e_kigyojigyosho, True)
                 End Select
 
                 If Cell <> vbNullString Then
                     '重複チェック
-                    If Chofuku(Cell, C, GRD) Then Exit Sub
+                    If Chofuku(Cell, R, GRD) Then Exit Sub
                     mblnEdit = True
                     Call drowSum()
                 End If

@@ -482,12 +482,12 @@ Friend Class frmJisseki
         KeyAscii = KeyAlpha(KeyAscii)
     End Sub
     ''' <summary>
-    ''' The caller passes the hit row index as x and the hit column index as Y. So below, Row holds
-    ''' the column index and Col holds the row index.
+    ''' RowIndex and ColumnIndex are the hit cell; below, Col holds the column index and Row the
+    ''' row index.
     ''' </summary>
-    Private Sub GRD_MouseDown(ByRef Button As System.Windows.Forms.MouseButtons, ByRef x As Single, ByRef Y As Single, ByVal grd As System.Windows.Forms.DataGridView)
-        Dim Row As Integer
+    Private Sub GRD_MouseDown(ByRef Button As System.Windows.Forms.MouseButtons, ByRef RowIndex As Single, ByRef ColumnIndex As Single, ByVal grd As System.Windows.Forms.DataGridView)
         Dim Col As Integer
+        Dim Row As Integer
         Dim work As String
         Dim Kbn0 As Module2.Kbn
         Select Case Button
@@ -495,34 +495,34 @@ Friend Class frmJisseki
             Case System.Windows.Forms.MouseButtons.Right
                 ' HitTest returns -1 outside the cells, for example on headers, so such clicks are
                 ' ignored.
-                If x < 0 Or Y < 0 Then Exit Sub
-                Row = CInt(Y)
-                Col = CInt(x)
+                If RowIndex < 0 Or ColumnIndex < 0 Then Exit Sub
+                Col = CInt(ColumnIndex)
+                Row = CInt(RowIndex)
 
-                Select Case Row
+                Select Case Col
                     Case 1
                         Kbn0 = Module2.Kbn.e_kigyojigyosho
                         ' A right-click on the code column (1) picks a facility code with GetCode,
                         ' which is then written into the clicked row.
-                        work = GetCode(Kbn0, grd.Item(Row, Col).Value, gKigyoCD)
+                        work = GetCode(Kbn0, grd.Item(Col, Row).Value, gKigyoCD)
                 End Select
 
                 If work <> vbNullString Then
                     ' A code already used in another row is rejected, and the row is left
                     ' unchanged.
-                    If Chofuku(work, Col) = True Then
+                    If Chofuku(work, Row) = True Then
                         Exit Sub
                     End If
                     ' Picking a code on the last row adds a row first, so a blank entry row stays
                     ' at the bottom.
-                    If Col < grd.Rows.Count - 1 Then
+                    If Row < grd.Rows.Count - 1 Then
                     Else
                         grd.Rows.Add()
                     End If
-                    Select Case Row
+                    Select Case Col
                         Case 1
-                            grd.Item(1, Col).Value = work
-                            grd.Item(0, Col).Value = GetName(work, Kbn.e_kigyojigyosho, True)
+                            grd.Item(1, Row).Value = work
+                            grd.Item(0, Row).Value = GetName(work, Kbn.e_kigyojigyosho, True)
                     End Select
                     mblnEdit = True
                     drowSum()

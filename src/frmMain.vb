@@ -34,7 +34,7 @@ Friend Class frmMain
     End Sub
 
 
-    Private Sub GRDERR_MouseDown(ByRef Button As MouseButtons, ByRef x As Single, ByRef Y As Single)
+    Private Sub GRDERR_MouseDown(ByRef Button As MouseButtons, ByRef RowIndex As Single, ByRef ColumnIndex As Single)
 
         Dim mRow As Integer
         Dim mCol As Integer
@@ -47,8 +47,8 @@ Friend Class frmMain
         ' header click, or a report window not listed below that leaves mGRD empty.
         On Error GoTo FINISH
 
-        mRow = x
-        mCol = Y
+        mRow = RowIndex
+        mCol = ColumnIndex
 
         With GRDERR
             ' Hidden columns 5 to 8, filled by SetErrMsg, hold the jump target: 5 is the 1-based
@@ -937,9 +937,8 @@ FINISH:
 
     Private Sub GRDERR_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles GRDERR.CellMouseDown
 
-        ' RowIndex is passed as x and ColumnIndex as Y. GRDERR_MouseDown treats x as the error row
-        ' and later replaces Y with the stored target column. A click on the header row passes -1
-        ' and ends in FINISH.
+        ' GRDERR_MouseDown treats RowIndex as the error row and takes the target column from that
+        ' row's hidden columns. A click on the header row passes -1 and ends in FINISH.
         GRDERR_MouseDown(e.Button, e.RowIndex, e.ColumnIndex)
     End Sub
 End Class

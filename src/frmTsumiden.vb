@@ -643,19 +643,19 @@ Partial Friend Class frmTsumiden
             With PECCGrd
                 Select Case gCol
                     Case 0
-                        JushinDate = JushinDate & gCol
+                        errLine = errLine & gCol
                         .Select()
                     Case 1 To 3
-                        JushinDate = JushinDate & gCol + 2
+                        errLine = errLine & gCol + 2
                         .Select()
                     Case 5
                         JushinDate = JushinDate & -1
                         .Select()
                     Case 6
-                        JushinDate = JushinDate & gCol - 5
+                        errLine = errLine & gCol - 5
                         .Select()
                     Case 7 To 20
-                        JushinDate = JushinDate & gCol - 2
+                        errLine = errLine & gCol - 2
                 End Select
             End With
 
@@ -836,7 +836,7 @@ Err_:
         End Select
     End Sub
 
-    Private Sub GRD_MouseDown(ByRef Button As System.Windows.Forms.MouseButtons, ByRef x As Single, ByRef Y As Single, ByVal GRD As DataGridView)
+    Private Sub GRD_MouseDown(ByRef Button As System.Windows.Forms.MouseButtons, ByRef RowIndex As Single, ByRef ColumnIndex As Single, ByVal GRD As DataGridView)
         Dim Ret As String : Ret = ""
 
         Select Case Button
@@ -844,11 +844,11 @@ Err_:
 
             Case System.Windows.Forms.MouseButtons.Right
                 '何もしない
-                If x < 0 Or Y < 0 Then Exit Sub
+                If RowIndex < 0 Or ColumnIndex < 0 Then Exit Sub
 
                 '座標と文字列を取得
-                Dim yy As Integer = CInt(Y)
-                Dim xx As Integer = CInt(x)
+                Dim yy As Integer = CInt(ColumnIndex)
+                Dim xx As Integer = CInt(RowIndex)
 
                 Dim Str As String : Str = ""
                 Dim intLopCnt As Integer
@@ -1074,8 +1074,6 @@ Err_:
         row = hit.RowIndex
         col = hit.ColumnIndex
 
-        ' The row index goes into the x parameter and the column index into Y, so inside
-        ' GRD_MouseDown xx is the row and yy is the column.
         GRD_MouseDown(e.Button, row, col, dg)
     End Sub
 

@@ -784,13 +784,13 @@ GoodbyeErr:
         End If
 
     End Sub
-    Private Sub MouseDown_Renamed(ByRef Button As System.Windows.Forms.MouseButtons, ByRef x As Integer, ByRef Y As Integer, ByRef GRD As System.Windows.Forms.DataGridView)
+    Private Sub MouseDown_Renamed(ByRef Button As System.Windows.Forms.MouseButtons, ByRef RowIndex As Integer, ByRef ColumnIndex As Integer, ByRef GRD As System.Windows.Forms.DataGridView)
         '-----------------------------------------------------------------------------
         '機能：マウスダウンイベント処理
         '
         '引数：Button  - (IN)
-        '      X       - (IN)
-        '      Y       - (IN)
+        '      RowIndex    - (IN)
+        '      ColumnIndex - (IN)
         '-----------------------------------------------------------------------------
 
         Dim ColData As String
@@ -799,55 +799,55 @@ GoodbyeErr:
         Select Case Button
             Case System.Windows.Forms.MouseButtons.Left
             Case System.Windows.Forms.MouseButtons.Right
-                If x < 0 Or Y < 0 Then Exit Sub
-                Select Case Y
+                If RowIndex < 0 Or ColumnIndex < 0 Then Exit Sub
+                Select Case ColumnIndex
                     Case 6
                         If GRD.Name = "GRDYUNYU1" Then
                             ' Right-clicking a code column (4, 6 or 9) opens a picker, and the
                             ' chosen code goes into that column with its name in the column to its
                             ' left. Grid 1 uses the crude-oil list; grids 2 and 3 use the product
                             ' list.
-                            tmp = GetCode(Kbn.e_genyu, GRD(6, x).Value, "")
+                            tmp = GetCode(Kbn.e_genyu, GRD(6, RowIndex).Value, "")
                         Else
-                            tmp = GetCode(Kbn.e_SEY, GRD(6, x).Value, "")
+                            tmp = GetCode(Kbn.e_SEY, GRD(6, RowIndex).Value, "")
                         End If
                     Case 9
-                        tmp = GetCode(Kbn.e_tanker, GRD(9, x).Value, "")
+                        tmp = GetCode(Kbn.e_tanker, GRD(9, RowIndex).Value, "")
                     Case 4
-                        tmp = GetCode(Kbn.e_kigyojigyosho, GRD(4, x).Value, "")
+                        tmp = GetCode(Kbn.e_kigyojigyosho, GRD(4, RowIndex).Value, "")
                     Case 0 To 2 '年月日
-                        EditData = GRD(0, x).Value & GRD(1, x).Value & GRD(2, x).Value
+                        EditData = GRD(0, RowIndex).Value & GRD(1, RowIndex).Value & GRD(2, RowIndex).Value
                         ColData = NzD(EditData)
                         tmp = GetDate(ColData)
                 End Select
                 If tmp <> vbNullString Then
                     ' A pick on the placeholder row first adds a real row at that index and stamps
                     ' its hidden column from the header.
-                    If x >= GRD.Rows.Count - 1 Then
+                    If RowIndex >= GRD.Rows.Count - 1 Then
                         GRD.Rows.Add()
                         GRD(GRD.Columns.Count - 1, GRD.Rows.Count - 2).Value = GetHead(GRDHEAD.Tag)
                     End If
-                    Select Case Y
+                    Select Case ColumnIndex
                         Case 0 To 2 '年月日
                             ' GetDate's result is split at fixed positions, so it must be year(4),
                             ' separator, month(2), separator, day(2), as in yyyy/MM/dd.
-                            GRD(0, x).Value = tmp.Substring(0, 4)
-                            GRD(1, x).Value = tmp.Substring(5, 2)
-                            GRD(2, x).Value = tmp.Substring(8, 2)
+                            GRD(0, RowIndex).Value = tmp.Substring(0, 4)
+                            GRD(1, RowIndex).Value = tmp.Substring(5, 2)
+                            GRD(2, RowIndex).Value = tmp.Substring(8, 2)
                         Case Else
-                            Select Case Y
+                            Select Case ColumnIndex
                                 Case 6
                                     If GRD.Name = "GRDYUNYU1" Then
-                                        GRD(5, x).Value = GetName(tmp, Kbn.e_genyu, False)
+                                        GRD(5, RowIndex).Value = GetName(tmp, Kbn.e_genyu, False)
                                     Else
-                                        GRD(5, x).Value = GetName(tmp, Kbn.e_SEY, False)
+                                        GRD(5, RowIndex).Value = GetName(tmp, Kbn.e_SEY, False)
                                     End If
                                 Case 9
-                                    GRD(8, x).Value = GetName(tmp, Kbn.e_tanker, False)
+                                    GRD(8, RowIndex).Value = GetName(tmp, Kbn.e_tanker, False)
                                 Case 4
-                                    GRD(3, x).Value = GetName(tmp, Kbn.e_kigyojigyosho, False)
+                                    GRD(3, RowIndex).Value = GetName(tmp, Kbn.e_kigyojigyosho, False)
                             End Select
-                            GRD(Y, x).Value = tmp
+                            GRD(ColumnIndex, RowIndex).Value = tmp
                     End Select
                     mblnEdit = True
                 End If
@@ -975,8 +975,6 @@ GoodbyeErr:
         Dim tgY As Integer = System.Windows.Forms.Control.MousePosition.Y - ptGrid.Y + grid.Top
         'セル位置を調べる
         Dim ht As System.Windows.Forms.DataGridView.HitTestInfo = grid.HitTest(tgX, tgY)
-        ' The row index is passed as x and the column index as Y, so inside MouseDown_Renamed x is
-        ' the row and Y the column.
         Call MouseDown_Renamed(e.Button, ht.RowIndex, ht.ColumnIndex, grid)
 
     End Sub

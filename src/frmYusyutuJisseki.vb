@@ -443,27 +443,27 @@ Next ctl
                             ' m33(3), and the rest go through f33.
                             If Err.H_Code = 0 Then
                                 errFormName = errFormName & 0
-                            ElseIf Err.H_Code >= 1 And Err.H_Code <= 3 Then
-                                errFormName = errFormName & f33(Err.H_Code)      ' 8:列番号
-                                Col = f33(Err.H_Code)
-                            ElseIf Err.H_Code = 4 Then ' 横にタイトル名がある場合
+                            ElseIf cnvIN.H_Code >= 1 And cnvIN.H_Code <= 3 Then
+                                errFormName = errFormName & f33(cnvIN.H_Code)      ' 8:列番号
+                                Col = f33(cnvIN.H_Code)
+                            ElseIf cnvIN.H_Code = 4 Then ' 横にタイトル名がある場合
                                 errFormName = errFormName & -1 ' 8:列番号
                             ElseIf Err.H_Code = 7 Then
                                 If grd.Name = "GRDYUSYUTU3" Then
                                     errFormName = errFormName & (m33(3) + 1)   ' 8:列番号        ' Add 2018/03/21
                                     Col = CInt(m33(3)) + 1
                                 Else
-                                    errFormName = errFormName & f33(Err.H_Code - 1)    ' 8:列番号
-                                    Col = f33(Err.H_Code - 1)
+                                    errFormName = errFormName & f33(cnvIN.H_Code - 1)    ' 8:列番号
+                                    Col = f33(cnvIN.H_Code - 1)
                                 End If
-                            ElseIf Err.H_Code > 4 Then
-                                errFormName = errFormName & f33(Err.H_Code - 1)    ' 8:列番号
-                                Col = f33(Err.H_Code - 1)
+                            ElseIf cnvIN.H_Code > 4 Then
+                                errFormName = errFormName & f33(cnvIN.H_Code - 1)    ' 8:列番号
+                                Col = f33(cnvIN.H_Code - 1)
                             End If
                             ' In command-line mode, only the cell named by gRow and gCol is
                             ' colored. Otherwise every reported cell is colored.
                             If gCommand Then
-                                If (gRow = Err.V_Code) And (gCol = Err.H_Code) Then
+                                If (gRow = cnvIN.V_Code) And (gCol = cnvIN.H_Code) Then
                                     If tmpline(8) = "0" Then                        ' Upd 2018/03/21
                                         grd.Item(Col, MYu).Style.BackColor = ERRBKCOLOR ' エラー                ' Add 2018/03/21
                                         errBaifu = True
@@ -493,7 +493,7 @@ Next ctl
                             ' Keeps the report line for the cell named on the command line. An
                             ' empty errString later means the checker no longer reported that
                             ' cell.
-                            If (gRow = Err.V_Code) And (gCol = Err.H_Code) Then
+                            If (gRow = cnvIN.V_Code) And (gCol = cnvIN.H_Code) Then
                                 errString = errFormName
                             End If
                         End If
@@ -752,7 +752,7 @@ JumpEnd:
             mblnEdit = True                          ' Add 2003/02/14
         End If
     End Sub
-    Private Sub MouseDown_Renamed(ByRef Button As System.Windows.Forms.MouseButtons, ByRef x As Single, ByRef Y As Single, ByRef GRD As DataGridView)
+    Private Sub MouseDown_Renamed(ByRef Button As System.Windows.Forms.MouseButtons, ByRef RowIndex As Single, ByRef ColumnIndex As Single, ByRef GRD As DataGridView)
         Dim str As String = Nothing
         Dim Row As Integer
         Dim Col As Integer
@@ -761,12 +761,12 @@ JumpEnd:
             Case System.Windows.Forms.MouseButtons.Right
                 ' HitTest returns -1 outside the cell area, such as on headers or empty space, so
                 ' those clicks pick nothing.
-                If x < 0 Or Y < 0 Then Exit Sub
+                If RowIndex < 0 Or ColumnIndex < 0 Then Exit Sub
                 ' Because of the caller's argument order, Row here holds the column index and Col
                 ' holds the row index. GRD.Item(Row, Col) is therefore Item(column, row). Keep the
                 ' two swaps together.
-                Row = Y
-                Col = x
+                Row = ColumnIndex
+                Col = RowIndex
                 Select Case Row
                    Case 6
                         Select Case GRD.Name
@@ -953,8 +953,6 @@ JumpEnd:
         Dim matrix As Drawing.Point = grd.PointToScreen(grd.Location)
         Dim mousepos As New Drawing.Point(MousePosition.X - matrix.X + grd.Left, MousePosition.Y - matrix.Y + grd.Top)
         Dim hit As DataGridView.HitTestInfo = grd.HitTest(mousepos.X, mousepos.Y)
-        ' The row index is passed as x and the column index as Y. MouseDown_Renamed relies on this
-        ' order.
         Call MouseDown_Renamed(e.Button, hit.RowIndex, hit.ColumnIndex, grd)
     End Sub
     ' Also when a cell is left: Mono reads the new row's cells as empty until after CellEndEdit.

@@ -456,36 +456,36 @@ Friend Class frmZaikoJisseki
     End Sub
 
     ''' <summary>
-    ''' The caller passes the hit-test row index as x and the column index as Y. So intRow holds the
-    ''' column and intCol the row, and Case 1 means the code column. A negative index means a header
-    ''' or a point outside the cells.
+    ''' RowIndex and ColumnIndex are the hit-test cell; intCol holds the column and intRow the row,
+    ''' and Case 1 means the code column. A negative index means a header or a point outside the
+    ''' cells.
     ''' </summary>
-    Private Sub MouseDown_Renamed(ByRef Button As MouseButtons, ByRef x As Single, ByRef Y As Single, ByRef GRD As DataGridView)
+    Private Sub MouseDown_Renamed(ByRef Button As MouseButtons, ByRef RowIndex As Single, ByRef ColumnIndex As Single, ByRef GRD As DataGridView)
         Dim CmdStrg As String = Nothing
         Select Case Button
             Case System.Windows.Forms.MouseButtons.Left
             Case System.Windows.Forms.MouseButtons.Right
-                If x < 0 Or Y < 0 Then Exit Sub
+                If RowIndex < 0 Or ColumnIndex < 0 Then Exit Sub
                 'UPGRADE_WARNING: DataGridView の .RowIndex には、-1 から作成されたインデックスが含まれています。詳細は、ヘルプをクリックしてください。
                 'UPGRADE_WARNING: DataGridView の .ColIndex には、-1 から作成されたインデックスが含まれています。詳細は、ヘルプをクリックしてください。
                 GRD.Select()
-                Dim intRow As Integer = CInt(Y)
-                Dim intCol As Integer = CInt(x)
-                Select Case intRow
+                Dim intCol As Integer = CInt(ColumnIndex)
+                Dim intRow As Integer = CInt(RowIndex)
+                Select Case intCol
                     Case 1
-                        CmdStrg = GetCode(Kbn.e_kigyojigyosho, GRD.Item(intRow, intCol).Value, gKigyoCD)
+                        CmdStrg = GetCode(Kbn.e_kigyojigyosho, GRD.Item(intCol, intRow).Value, gKigyoCD)
                 End Select
                 If CmdStrg <> Nothing Then
                     ' When Chofuku finds the value in column 1 of another row, nothing changes.
-                    If Chofuku(CmdStrg, intCol, GRD) Then Exit Sub
+                    If Chofuku(CmdStrg, intRow, GRD) Then Exit Sub
                     ' Right-click picks add a new row only while the grid has fewer than 80 rows.
                     If GRD.Rows.Count < 80 Then
-                        If intCol >= GRD.Rows.Count - 1 Then GRD.Rows.Add()
+                        If intRow >= GRD.Rows.Count - 1 Then GRD.Rows.Add()
                     End If
-                    Select Case intRow
+                    Select Case intCol
                         Case 1
-                            GRD.Item(1, intCol).Value = CmdStrg
-                            GRD.Item(0, intCol).Value = GetName(CmdStrg, Kbn.e_kigyojigyosho, True)
+                            GRD.Item(1, intRow).Value = CmdStrg
+                            GRD.Item(0, intRow).Value = GetName(CmdStrg, Kbn.e_kigyojigyosho, True)
                     End Select
                     mblnEdit = True
                     Call drowSum()
@@ -632,8 +632,8 @@ Friend Class frmZaikoJisseki
         Dim stErr As Boolean
         Dim CsvCount As Integer
         Dim Target As DataGridView
-        Dim SetColorRed As Boolean
-        Dim SetColorBlue As Boolean
+        Dim blnLineError As Boolean
+        Dim blnErrorFound As Boolean
         Dim lngCount As Integer
         Dim lngPosCode As Integer
         Dim TabID As Integer
@@ -690,7 +690,7 @@ Friend Class frmZaikoJisseki
                     Exit Do
                 End If
                 If UCase(CsvItem) = "LINE-ERROR" Then
-                    SetColorRed = True
+                    blnLineError = True
                     Exit Do
                 End If
                 If Len(CsvItem) > 0 Then
@@ -760,9 +760,9 @@ Friend Class frmZaikoJisseki
                                 ' colour, so an error outranks a warning whatever the line order.
                                 If CsvLine(8) = "0" Then
                                     Target.Item(i, lngCount).Style.BackColor = ERRBKCOLOR
-                                    ' SetColorBlue is set only by errors, not warnings, and it
+                                    ' blnErrorFound is set only by errors, not warnings, and it
                                     ' chooses which save prompt follows.
-                                    SetColorBlue = True
+                                    blnErrorFound = True
                                 Else
                                     If Target.Item(i, lngCount).Style.BackColor <> ERRBKCOLOR Then
                                         Target.Item(i, lngCount).Style.BackColor = WNGBKCOLOR
@@ -772,7 +772,7 @@ Friend Class frmZaikoJisseki
                         Else
                             If CsvLine(8) = "0" Then
                                 Target.Item(i, lngCount).Style.BackColor = ERRBKCOLOR
-                                SetColorBlue = True
+                                blnErrorFound = True
                             Else
                                 If Target.Item(i, lngCount).Style.BackColor <> ERRBKCOLOR Then
                                     Target.Item(i, lngCount).Style.BackColor = WNGBKCOLOR
@@ -811,7 +811,7 @@ Friend Class frmZaikoJisseki
 
                 End If
             Else
-                If SetColorRed Then
+                If blnLineError Then
                     Dim AnserLine As Object = SetMsgBox("エラーが発生しました" & vbCrLf & "報告データ内の不可視項目が破損している可能性があります" & vbCrLf & "ヘッダ項目を修正しますか？", MsgBoxStyle.YesNo, Me.Text)
 
                     If AnserLine = MsgBoxResult.Yes Then
@@ -852,7 +852,7 @@ Friend Class frmZaikoJisseki
             ' With findings present, the user may still save. Answering No falls through to the
             ' error list below.
             If Not gCommand Then
-                If Not SetColorBlue Then
+                If Not blnErrorFound Then
                     If SetMsgBox("警告が存在しますが保存しますか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, "") = MsgBoxResult.Yes Then
                         If Not InsertDB(Me.Tag, strDataFile, mSyubetsu) Then
                             Exit Function
