@@ -75,7 +75,7 @@ Friend Class clsCab32
 
         pstrInFileOld = pstrInFile
         Dim MyDir As New System.IO.DirectoryInfo(pstrInFile)
-        Dim strIniFile As String
+        Dim strExtractDir As String
 
         ' A zero result from the archive check takes the compress path; any other result treats
         ' InFile as an existing CAB and extracts it.
@@ -149,9 +149,9 @@ Friend Class clsCab32
             strMakeDir = DirMemberSplit & MakeDir
 
             '解凍フォルダーの名前
-            strIniFile = strMakeDir
+            strExtractDir = strMakeDir
             ' Makes sure the destination is passed with a trailing backslash.
-            pbsl = FncGetpbsl(strIniFile)
+            pbsl = FncGetpbsl(strExtractDir)
 
             strCmdLine = strCmdLine & " " & Chr(34) & pstrInFile & Chr(34)
             strCmdLine = strCmdLine & " " & Chr(34) & DirMemberSplit & MakeDir & pbsl & Chr(34) & " " & "*.*"

@@ -754,7 +754,7 @@ Friend Class frmGenyuZaiko
 	End Sub
 	
 	Public Function CheckItem() As Object
-		Dim MsgErrLine As String
+		Dim strResultFile As String
 		Dim MsgErrMsg As String
 		Dim Kbn22 As Boolean
 		Dim Kbn23 As Boolean
@@ -792,12 +792,12 @@ Friend Class frmGenyuZaiko
         ' ErrChk fills this 255-character buffer, and the text up to the first null is the result
         ' file path. If no null is left, InStr gives 0, Left gets -1 and the error handler takes
         ' over.
-        MsgErrLine = StrDup(255, vbNullChar)
+        strResultFile = StrDup(255, vbNullChar)
 
-        Call ErrChk(mFile, mType, mSyubetsu, MsgErrLine, 0, "", "", "", ButtonRet.BR_NOTEDIT)
-        MsgErrLine = Strings.Left(MsgErrLine, InStr(MsgErrLine, vbNullChar) - 1)
+        Call ErrChk(mFile, mType, mSyubetsu, strResultFile, 0, "", "", "", ButtonRet.BR_NOTEDIT)
+        strResultFile = Strings.Left(strResultFile, InStr(strResultFile, vbNullChar) - 1)
 
-        If IsFile(MsgErrLine) > 0 Then
+        If IsFile(strResultFile) > 0 Then
 
             Call ClearColorGrid(GRDYUSOJO1)
             Call ClearColorGrid(GRDYUSOJO2)
@@ -815,7 +815,7 @@ Friend Class frmGenyuZaiko
             ' a comma-separated finding. In a finding, field 1 is the date, 3 the data type, 6 the
             ' running row, 7 the item, 8 "0" for an error and anything else for a warning, and 9
             ' the message text.
-            FileOpen(lngField, MsgErrLine, OpenMode.Input) 'OPEN FOR INPUT!
+            FileOpen(lngField, strResultFile, OpenMode.Input) 'OPEN FOR INPUT!
 
             Do While Not EOF(lngField)
                 ' Cnt3 counts every line read, keyword included, so Cnt3 = 1 after COMPLETE means

@@ -697,13 +697,13 @@ LocalErr:
 ' Checks every key that FncSendMail reads, so that its CShort and CInt conversions and its mail
 ' settings get usable values. Every failure sets ErrMsg and leaves through LocalErr, which
 ' releases objIni.
-Dim tempVl_01 As String
-Dim tempVl_02 As String
-Dim tempVl_03 As String
-Dim tempVl_04 As String
-Dim tempVl_05 As String
-Dim tempVl_06 As String
-Dim tempVl_07 As String
+Dim strSmtp As String
+Dim strValue As String
+Dim strMailUserId As String
+Dim strMailPassword As String
+Dim strSubject As String
+Dim strMailAdress As String
+Dim strUserMailAdress As String
 Dim intCert As Short
 Dim intPort As Integer
 Dim objIni As clsIniFile
@@ -715,65 +715,63 @@ Dim objIni As clsIniFile
 
         objIni = New clsIniFile
 
-        tempVl_01 = objIni.GetValue(m_strIniPath, "MAIL", "SMTP", 0)
-        If tempVl_01 = "" Then
+        strSmtp = objIni.GetValue(m_strIniPath, "MAIL", "SMTP", 0)
+        If strSmtp = "" Then
             ErrMsg = "メール送信に必要な基本設定のメール設定が設定されていません。"
             GoTo LocalErr
         End If
 
-        tempVl_02 = objIni.GetValue(m_strIniPath, "MAIL", "CERTIFY", 0)
+        strValue = objIni.GetValue(m_strIniPath, "MAIL", "CERTIFY", 0)
         ' CERTIFY must parse as an integer. Zero means no authentication, so the MAIL USERID and
         ' PASSWORD keys are required only when it is nonzero.
-        If Not Integer.TryParse(tempVl_02, intCert) Then
+        If Not Integer.TryParse(strValue, intCert) Then
             ErrMsg = "メール送信に必要な基本設定のメール設定が設定されていません。"
             GoTo LocalErr
         End If
 
         If intCert = 0 Then
-            tempVl_03 = ""
-            tempVl_04 = ""
+            strMailUserId = ""
+            strMailPassword = ""
         Else
-            tempVl_03 = objIni.GetValue(m_strIniPath, "MAIL", "USERID", 0)
-            If tempVl_03 = "" Then
+            strMailUserId = objIni.GetValue(m_strIniPath, "MAIL", "USERID", 0)
+            If strMailUserId = "" Then
                 ErrMsg = "メール送信に必要な基本設定のメール設定が設定されていません。"
                 GoTo LocalErr
             End If
-            tempVl_04 = objIni.GetValue(m_strIniPath, "MAIL", "PASSWORD", 0)
-            If tempVl_04 = "" Then
+            strMailPassword = objIni.GetValue(m_strIniPath, "MAIL", "PASSWORD", 0)
+            If strMailPassword = "" Then
                 ErrMsg = "メール送信に必要な基本設定のメール設定が設定されていません。"
                 GoTo LocalErr
             End If
         End If
 
-        tempVl_05 = objIni.GetValue(m_strIniPath, "MAIL", "SUBJECT", 0)
-        If tempVl_05 = "" Then
+        strSubject = objIni.GetValue(m_strIniPath, "MAIL", "SUBJECT", 0)
+        If strSubject = "" Then
             ErrMsg = "メール送信に必要な基本設定のメール設定が設定されていません。"
             GoTo LocalErr
         End If
 
-        ' tempVl_02 is reused here only for the empty check. The earlier CERTIFY value has already
-        ' been parsed into intCert.
-        tempVl_02 = objIni.GetValue(m_strIniPath, "USER", "USERID", 0)
-        If tempVl_02 = "" Then
+        strValue = objIni.GetValue(m_strIniPath, "USER", "USERID", 0)
+        If strValue = "" Then
             ErrMsg = "メール送信に必要な基本設定のユーザ設定が設定されていません。"
             GoTo LocalErr
         End If
 
-        tempVl_06 = objIni.GetValue(m_strIniPath, "MAIL", "MAILADRESS", 0)
-        If tempVl_06 = "" Then
+        strMailAdress = objIni.GetValue(m_strIniPath, "MAIL", "MAILADRESS", 0)
+        If strMailAdress = "" Then
             ErrMsg = "メール送信に必要な基本設定のメール設定が設定されていません。"
             GoTo LocalErr
         End If
 
-        tempVl_02 = objIni.GetValue(m_strIniPath, "MAIL", "PORT", 0)
+        strValue = objIni.GetValue(m_strIniPath, "MAIL", "PORT", 0)
         ' PORT is checked only for parsing as an integer. Its range is not checked.
-        If Not Integer.TryParse(tempVl_02, intPort) Then
+        If Not Integer.TryParse(strValue, intPort) Then
             ErrMsg = "メール送信に必要な基本設定のメール設定が設定されていません。"
             GoTo LocalErr
         End If
 
-        tempVl_07 = objIni.GetValue(m_strIniPath, "USER", "MAILADRESS", 0)
-        If tempVl_07 = "" Then
+        strUserMailAdress = objIni.GetValue(m_strIniPath, "USER", "MAILADRESS", 0)
+        If strUserMailAdress = "" Then
             ErrMsg = "メール送信に必要な基本設定のユーザ設定が設定されていません。"
             GoTo LocalErr
         End If

@@ -378,7 +378,7 @@ Partial Friend Class frmTsumiden
         Dim strErrLck As String
         Dim blnHead As Boolean
         Dim PECCRow As Integer
-        Dim JushinDate As String
+        Dim errLine As String
         Dim honsuu As Integer
         Dim intLck As Short
         Dim strErrLine As String
@@ -459,14 +459,14 @@ Partial Friend Class frmTsumiden
 
                     If gLng_Convert_ListCaption(FenreraCnvNam, FenreraCnvInf) >= 0 Then
 
-                        JushinDate = Me.Text & ","
-                        JushinDate = JushinDate & TABMAIN.TabPages(0).Text & ","
-                        JushinDate = JushinDate & FenreraCnvInf.V_Name & ","
-                        JushinDate = JushinDate & FenreraCnvInf.H_Name & ","
-                        JushinDate = JushinDate & Temp(9) & ","
+                        errLine = Me.Text & ","
+                        errLine = errLine & TABMAIN.TabPages(0).Text & ","
+                        errLine = errLine & FenreraCnvInf.V_Name & ","
+                        errLine = errLine & FenreraCnvInf.H_Name & ","
+                        errLine = errLine & Temp(9) & ","
                         ' The literal 1 is the tab number written into the message line.
-                        JushinDate = JushinDate & (1) & ","
-                        JushinDate = JushinDate & FenreraCnvNam.V_Code & ","
+                        errLine = errLine & (1) & ","
+                        errLine = errLine & FenreraCnvNam.V_Code & ","
 
                         With GRDTSUMIDEN1
                             ' Item 0 maps to column 0, items 1-3 and 6-20 to column f31(item-1),
@@ -474,15 +474,15 @@ Partial Friend Class frmTsumiden
                             ' after the last comma.
                             Select Case FenreraCnvNam.H_Code
                                 Case 0
-                                    JushinDate = JushinDate & 0
+                                    errLine = errLine & 0
                                 Case 1 To 3
-                                    JushinDate = JushinDate & f31(FenreraCnvNam.H_Code - 1)
+                                    errLine = errLine & f31(FenreraCnvNam.H_Code - 1)
                                 Case 5
-                                    JushinDate = JushinDate & -1
+                                    errLine = errLine & -1
                                 Case 6
-                                    JushinDate = JushinDate & f31(FenreraCnvNam.H_Code - 1)
+                                    errLine = errLine & f31(FenreraCnvNam.H_Code - 1)
                                 Case 7 To 20
-                                    JushinDate = JushinDate & f31(FenreraCnvNam.H_Code - 1)
+                                    errLine = errLine & f31(FenreraCnvNam.H_Code - 1)
                             End Select
                         End With
 
@@ -520,14 +520,14 @@ Partial Friend Class frmTsumiden
 
                         GRDTSUMIDEN1.Refresh()
 
-                        JushinDate = JushinDate & ",GRDTSUMIDEN"
+                        errLine = errLine & ",GRDTSUMIDEN"
 
-                        mstrErr = mstrErr & JushinDate & vbCrLf
+                        mstrErr = mstrErr & errLine & vbCrLf
 
                         ' strWork keeps the message for the cell named on the command line so it
                         ' can be shown alone afterwards.
                         If gRow = FenreraCnvNam.V_Code AndAlso FenreraCnvNam.H_Code >= 1 AndAlso gCol = f31(FenreraCnvNam.H_Code - 1) Then
-                            strWork = JushinDate
+                            strWork = errLine
                         End If
                     End If
                 End If
@@ -649,7 +649,7 @@ Partial Friend Class frmTsumiden
                         errLine = errLine & gCol + 2
                         .Select()
                     Case 5
-                        JushinDate = JushinDate & -1
+                        errLine = errLine & -1
                         .Select()
                     Case 6
                         errLine = errLine & gCol - 5

@@ -345,8 +345,8 @@ Next ctl
         Dim errString As String
         Dim strings(8) As String
         Dim MYu As Integer                    ' Add 2018/03/21
-        Dim MseyToYu As mtypCnvName_OUT
-        Dim Err As mtypCnvName_IN
+        Dim cnvOUT As mtypCnvName_OUT
+        Dim cnvIN As mtypCnvName_IN
         Dim ErrTab As Integer
         Dim errCell As DataGridViewCell
         Dim errFormName As String
@@ -395,15 +395,15 @@ Next ctl
                 Else
                     If Len(Buff) > 0 Then
                         tmpline = Split(Buff, ",")
-                        Err.DataType = tmpline(3)                           ' データ区分(TMP[3])
-                        Err.JushinDate = tmpline(1)                         ' 受信年月日(TMP[1])
-                        Err.MotoFile = downLoadFileName                     ' 元ファイル名(ダウンロードファイル名と同じ)
-                        Err.V_Code = tmpline(6)                             ' 縦コード(TMP[6])
-                        Err.H_Code = tmpline(7)                             ' 横コード(TMP[7])
-                        lCode = gLng_Convert_ListCaption(Err, MseyToYu)     ' 入力チェックメッセージテーブル変換(項目名取得)
+                        cnvIN.DataType = tmpline(3)                           ' データ区分(TMP[3])
+                        cnvIN.JushinDate = tmpline(1)                         ' 受信年月日(TMP[1])
+                        cnvIN.MotoFile = downLoadFileName                     ' 元ファイル名(ダウンロードファイル名と同じ)
+                        cnvIN.V_Code = tmpline(6)                             ' 縦コード(TMP[6])
+                        cnvIN.H_Code = tmpline(7)                             ' 横コード(TMP[7])
+                        lCode = gLng_Convert_ListCaption(cnvIN, cnvOUT)     ' 入力チェックメッセージテーブル変換(項目名取得)
                         If lCode >= 0 Then
                             errFormName = Me.Text & ","                     ' エラー情報ファイルの 1:フォーム名
-                            Select Case Err.V_Code
+                            Select Case cnvIN.V_Code
                                 ' Maps the overall vertical code to a grid using the cumulative
                                 ' counts that SaveCSV stored in mTab.
                                 Case Is < mTab(1)
@@ -423,10 +423,10 @@ Next ctl
                             End Select
                             ' This is the row inside the chosen grid: the overall index minus the
                             ' rows of the earlier grids.
-                            MYu = Err.V_Code - mTab(ErrTab - 1)           ' Add 2018/03/21
+                            MYu = cnvIN.V_Code - mTab(ErrTab - 1)           ' Add 2018/03/21
                             errFormName = errFormName & Me.TABMAIN.TabPages(ErrTab - 1).Text & "," ' エラー情報ファイルの 2:タブ名
                             Select Case ErrTab
-                                Case 1 : errFormName = errFormName & MseyToYu.V_Name & ","  ' 3:表の前の表示
+                                Case 1 : errFormName = errFormName & cnvOUT.V_Name & ","  ' 3:表の前の表示
                                 ' This is the one-based row shown in the message. Rows.Count - 1
                                 ' leaves out the new row. For example, grid 1 with 5 data rows and
                                 ' vertical code 6 gives 6 - 5 + 1 = row 2. The string field
@@ -434,21 +434,21 @@ Next ctl
                                 Case 2 : errFormName = errFormName & tmpline(6) - (GRDYUSYUTU1.Rows.Count - 1) + 1 & "行目,"
                                 Case 3 : errFormName = errFormName & tmpline(6) - ((GRDYUSYUTU1.Rows.Count - 1 + (GRDYUSYUTU2.Rows.Count - 1))) + 1 & "行目,"
                             End Select
-                            errFormName = errFormName & MseyToYu.H_Name & "," ' 4:HサブCaption
+                            errFormName = errFormName & cnvOUT.H_Name & "," ' 4:HサブCaption
                             errFormName = errFormName & tmpline(9) & "," ' 5:エラーメッセージCaption
                             errFormName = errFormName & ErrTab & "," ' 6:タブ番号 ⇒ページ切り替えに有効な形に変更
                             errFormName = errFormName & MYu & "," ' 7:行番号
                             ' The horizontal code becomes a grid column for field 8. 0 stays 0, 4
                             ' becomes -1, the bonded grid's code 7 becomes the column after
                             ' m33(3), and the rest go through f33.
-                            If Err.H_Code = 0 Then
+                            If cnvIN.H_Code = 0 Then
                                 errFormName = errFormName & 0
                             ElseIf cnvIN.H_Code >= 1 And cnvIN.H_Code <= 3 Then
                                 errFormName = errFormName & f33(cnvIN.H_Code)      ' 8:列番号
                                 Col = f33(cnvIN.H_Code)
                             ElseIf cnvIN.H_Code = 4 Then ' 横にタイトル名がある場合
                                 errFormName = errFormName & -1 ' 8:列番号
-                            ElseIf Err.H_Code = 7 Then
+                            ElseIf cnvIN.H_Code = 7 Then
                                 If grd.Name = "GRDYUSYUTU3" Then
                                     errFormName = errFormName & (m33(3) + 1)   ' 8:列番号        ' Add 2018/03/21
                                     Col = CInt(m33(3)) + 1

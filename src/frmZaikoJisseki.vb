@@ -646,7 +646,7 @@ Friend Class frmZaikoJisseki
 
         Dim FreeF As Integer
         Dim trc As Boolean
-        Dim Win31Temp As String
+        Dim strResultFile As String
 
         ' An unedited screen asks before re-checking, except in gCommand mode.
         If Not mblnEdit Then
@@ -661,11 +661,11 @@ Friend Class frmZaikoJisseki
 
         ' ErrChk writes the result-file path into this 255-character buffer padded with NUL
         ' characters. Only the text before the first NUL is kept as the path.
-        Win31Temp = New String(Chr(0), 255)
-        Call ErrChk(strDataFile, mType, mSyubetsu, Win31Temp, 0, "", "", "", ButtonRet.BR_NOTEDIT)
-        Win31Temp = VB.Left(Win31Temp, InStr(Win31Temp, Chr(0)) - 1)
+        strResultFile = New String(Chr(0), 255)
+        Call ErrChk(strDataFile, mType, mSyubetsu, strResultFile, 0, "", "", "", ButtonRet.BR_NOTEDIT)
+        strResultFile = VB.Left(strResultFile, InStr(strResultFile, Chr(0)) - 1)
 
-        If IsFile(Win31Temp) > 0 Then
+        If IsFile(strResultFile) > 0 Then
             ClearColorGrid(GRDSEIYUJO1)
             ClearColorGrid(GRDSEIYUJO2)
             mstrErr = Nothing
@@ -674,7 +674,7 @@ Friend Class frmZaikoJisseki
             ' later on therefore means the checker reported nothing before COMPLETE.
             CsvCount = 0
             FreeF = FreeFile()
-            FileOpen(FreeF, Win31Temp, OpenMode.Input)
+            FileOpen(FreeF, strResultFile, OpenMode.Input)
             Do While Not EOF(FreeF)
                 CsvCount = CsvCount + 1
                 CsvItem = LineInput(FreeF)
