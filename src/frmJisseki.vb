@@ -398,10 +398,10 @@ Friend Class frmJisseki
         ' Editing is allowed only while Save is enabled.
         Cancel = (Not Command1.Enabled)
 
-        ' GetAsyncKeyState(16) tests the Shift key. Its high bit (32768) is set while the key is
-        ' held, and that cancels the edit.
+        ' GetAsyncKeyState(VK_SHIFT) tests the Shift key. Its high bit (&H8000) is set while the key
+        ' is held, and that cancels the edit.
         If Cancel = False Then _
-            Cancel = GetAsyncKeyState(16) And 32768
+            Cancel = GetAsyncKeyState(VK_SHIFT) And &H8000
         If Command1.Enabled = False Then Cancel = True
 
         Select Case Col

@@ -47,24 +47,24 @@ Friend Class frmMaster
     End Sub
 
     Private Sub frmMaster_Activated(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles MyBase.Activated
-        ' mCodes holds the master kind as a string; "5" to "12" pick a named master, and anything
-        ' else means general codes.
+        ' mCodes holds the master kind as a string; e_tanker to e_chiiki pick a named master, and
+        ' anything else means general codes.
         Select Case mCodes
-            Case CStr(5)
+            Case CStr(Kbn.e_tanker)
                 Me.Text = "船舶コードを選択してください"
-            Case CStr(6)
+            Case CStr(Kbn.e_tsumi)
                 Me.Text = "積出港コードを選択してください"
-            Case CStr(7)
+            Case CStr(Kbn.e_genyu)
                 Me.Text = "原油油種コードを選択してください"
-            Case CStr(8)
+            Case CStr(Kbn.e_kigyojigyosho)
                 Me.Text = "企業事業所コードを選択してください"
-            Case CStr(9)
+            Case CStr(Kbn.e_kyokyu)
                 Me.Text = "供給者コードを選択してください"
-            Case CStr(10)
+            Case CStr(Kbn.e_kigyo)
                 Me.Text = "企業コードを選択してください"
-            Case CStr(11)
+            Case CStr(Kbn.e_yosen)
                 Me.Text = "用船区分コードを選択してください"
-            Case CStr(12)
+            Case CStr(Kbn.e_chiiki)
                 Me.Text = "地域コードを選択してください"
             Case Else
                 Me.Text = "コードを選択してください"
@@ -97,7 +97,7 @@ Friend Class frmMaster
         List1.Items.Clear()
 
         Select Case mCodes
-            Case CStr(5)
+            Case CStr(Kbn.e_tanker)
                 If Len(txtS.Text) > 0 Then
                     For I = 0 To cntTanker - 1
                         ' The input is upper-cased, then compared with the same number of leading
@@ -112,7 +112,7 @@ Friend Class frmMaster
                         List1.Items.Add(mTanker(I).TankerCode & vbTab & mTanker(I).TankerName)
                     Next I
                 End If
-            Case CStr(6)
+            Case CStr(Kbn.e_tsumi)
                 If Len(txtS.Text) > 0 Then
                     For I = 0 To cntTSUMI - 1
                         If InStr(1, Strings.Left(mTSUMI(I).TsumiName, Len(txtS.Text)), UCase(txtS.Text)) > 0 Then
@@ -124,7 +124,7 @@ Friend Class frmMaster
                         List1.Items.Add(mTSUMI(I).TsumiCode & vbTab & mTSUMI(I).TsumiName)
                     Next I
                 End If
-            Case CStr(7)
+            Case CStr(Kbn.e_genyu)
                 If Len(txtS.Text) > 0 Then
                     For I = 0 To cntGENYU - 1
                         If InStr(1, Strings.Left(mGENYU(I).GenyuName, Len(txtS.Text)), UCase(txtS.Text)) > 0 Then
@@ -136,7 +136,7 @@ Friend Class frmMaster
                         List1.Items.Add(mGENYU(I).GenyuCode & vbTab & mGENYU(I).GenyuName)
                     Next I
                 End If
-            Case CStr(8)    '企業事業所
+            Case CStr(Kbn.e_kigyojigyosho)    '企業事業所
                 If Len(txtS.Text) > 0 Then
                     For I = 0 To cntKIGYOJIGYOSHO - 1
                         ' With a company code in Kigyo, only that company's sites are listed,
@@ -167,7 +167,7 @@ Friend Class frmMaster
                         End If
                     Next I
                 End If
-            Case CStr(9)
+            Case CStr(Kbn.e_kyokyu)
                 If Len(txtS.Text) > 0 Then
                     For I = 0 To cntKYOKYU - 1
                         If InStr(1, Strings.Left(mKYOKYU(I).KyokyuName, Len(txtS.Text)), UCase(txtS.Text)) > 0 Then
@@ -179,7 +179,7 @@ Friend Class frmMaster
                         List1.Items.Add(mKYOKYU(I).KyokyuCode & vbTab & mKYOKYU(I).KyokyuName)
                     Next I
                 End If
-            Case CStr(10)
+            Case CStr(Kbn.e_kigyo)
                 If Len(txtS.Text) > 0 Then
                     For I = 0 To cntKIGYO - 1
                         If InStr(1, Strings.Left(mKigyo(I).KigyoName, Len(txtS.Text)), UCase(txtS.Text)) > 0 Then
@@ -191,7 +191,7 @@ Friend Class frmMaster
                         List1.Items.Add(mKigyo(I).KigyoCode & vbTab & mKigyo(I).KigyoName)
                     Next I
                 End If
-            Case CStr(11)
+            Case CStr(Kbn.e_yosen)
                 If Len(txtS.Text) > 0 Then
                     For I = 0 To cntYOSEN - 1
                         If InStr(1, Strings.Left(mYOSEN(I).YosenSyurui, Len(txtS.Text)), UCase(txtS.Text)) > 0 Then
@@ -203,7 +203,7 @@ Friend Class frmMaster
                         List1.Items.Add(mYOSEN(I).YosenKbn & vbTab & mYOSEN(I).YosenSyurui)
                     Next I
                 End If
-            Case CStr(12)
+            Case CStr(Kbn.e_chiiki)
                 If Len(txtS.Text) > 0 Then
                     For I = 0 To cntCHIIKI - 1
                         If InStr(1, Strings.Left(mCHIIKI(I).ChiikiName, Len(txtS.Text)), UCase(txtS.Text)) > 0 Then

@@ -85,8 +85,8 @@ Friend Class frmYusyutuJisseki
         Dim Cancel As Boolean = eventArgs.Cancel
         Dim UnloadMode As System.Windows.Forms.CloseReason = eventArgs.CloseReason
         If mblnEdit Then
-            ' Style 20 is Yes/No (4) plus the critical icon (16). Answering No cancels the close.
-            If MsgBox("画面内は編集されていますが、破棄して終了しますか?", 20) = MsgBoxResult.Yes Then
+            ' Answering No cancels the close.
+            If MsgBox("画面内は編集されていますが、破棄して終了しますか?", MsgBoxStyle.Critical Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 Cancel = False
             Else
                 Cancel = True
@@ -735,8 +735,7 @@ JumpEnd:
         End If
         '*** DELETE－行削除 *****************************************************************************
         If KeyCode = System.Windows.Forms.Keys.Delete Then                                             ' ※ファンクションキー(DelLine) 03/01/18
-            ' Style 20 is Yes/No (4) plus the critical icon (16).
-            If MsgBox("現在選択されている行を削除しますか?", 20) = MsgBoxResult.No Then
+            If MsgBox("現在選択されている行を削除しますか?", MsgBoxStyle.Critical Or MsgBoxStyle.YesNo) = MsgBoxResult.No Then
                 Exit Sub
             End If
             ' With a single row left, that row is the grid's new-row placeholder, which cannot be

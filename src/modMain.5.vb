@@ -342,7 +342,6 @@ SelectGrid:
         ' The flag is cleared so that CheckItem runs only on the first open after the commit
         ' button.
         If gCommand = True Then
-            '#2277
             frmS1.CheckItem()
             gCommand = False
         End If

@@ -640,9 +640,9 @@ GoError:
 
         SPSApFrm.Hide()
 
-        ' A timeout of -1 means wait with no limit. The UI thread blocks here until the launched
-        ' program exits.
-        lngRES3 = WaitForSingleObject(lngRES2, -1)
+        ' INFINITE waits with no limit. The UI thread blocks here until the launched program
+        ' exits.
+        lngRES3 = WaitForSingleObject(lngRES2, INFINITE)
         lngRES3 = CloseHandle(lngRES2)
 
         SPSApFrm.Show()

@@ -425,9 +425,9 @@ L0:
 		
 		If Len(Command()) > 0 Then
 			gStrCommand = Command()
-			' GetAsyncKeyState sets bit &H8000 while a key is held, and TBSTYLE_TRANSPARENT has
-			' that value, so holding Ctrl at launch copies the raw command line to the clipboard.
-			If GetAsyncKeyState(VK_CONTROL) And TBSTYLE_TRANSPARENT Then
+			' GetAsyncKeyState sets bit &H8000 while a key is held, so holding Ctrl at launch copies
+			' the raw command line to the clipboard.
+			If GetAsyncKeyState(VK_CONTROL) And &H8000 Then
 				My.Computer.Clipboard.SetText(Command())
 			End If
 			
