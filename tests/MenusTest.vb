@@ -93,6 +93,27 @@ Public Class MenusTest
         Assert.Empty(Directory.GetFiles(ConfigDir, "tmp*.txt"))
     End Sub
 
+    ''' <summary>On the 35 report a CSV line too short for its tab fails the read, which leaves no file open: the next read works.</summary>
+    <Fact> Public Sub CsvReadOfAShortLineFailsAndTheNextReadWorks()
+        Reset()
+        WriteReport("KI20250301" & Kigyo & "-w06.csv", Header34.Replace("34A", "35A"))
+        StartProgram()
+        Ui(Sub()
+               MyProject.Forms.frmStart.cboR7.SelectedItem = "2025/03/01"
+               MyProject.Forms.frmStart.cmdEdit7.PerformClick()
+           End Sub)
+        Dim picked = Path.Combine(Root, "in.csv")
+        File.WriteAllText(picked, "351,2025" & vbCrLf)
+        Answers.Enqueue(MsgBoxResult.Ok)
+        Pick(picked)
+        Ui(Sub() MyProject.Forms.frmMain.mnuCsvRead.PerformClick())
+        Assert.Equal("CSVファイルの読み込みに失敗しました", Messages.Last())
+        File.WriteAllText(picked, "351,2025,03,01,101011,1000" & vbCrLf)
+        Answers.Enqueue(MsgBoxResult.Ok)
+        Ui(Sub() MyProject.Forms.frmMain.mnuCsvRead.PerformClick())
+        Assert.Contains("からデータを読み込みました", Messages.Last())
+    End Sub
+
     <Fact> Public Sub VersionShowsFrmVersionModallyAndQuitEndsTheProgram()
         Reset()
         StartProgram()

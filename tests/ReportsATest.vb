@@ -50,6 +50,7 @@ Public Class ReportsATest
     ''' <summary>Starts the program on fresh settings; a report of the row, if given, is in the data folder first.</summary>
     Private Shared Sub Start(Optional r As Row = Nothing, Optional line As String = Nothing)
         Reset()
+        gblnUnload = False ' a fresh program; an earlier test's frmMain close leaves it set
         If r IsNot Nothing Then File.WriteAllLines(ReportFile(r, Day1), {Header(r, Day1), line})
         StartProgram()
     End Sub
@@ -271,6 +272,13 @@ Public Class ReportsATest
         Settle(Function() g(dateCol, 0).Value IsNot Nothing)
         Assert.Equal({"2025", "03", "15"}, {Cell(g, dateCol, 0), Cell(g, dateCol + 1, 0), Cell(g, dateCol + 2, 0)})
         Answers.Enqueue(MsgBoxResult.Yes)
+        Click(g, CellPoint(g, codeCol, 1))   ' Delete on the blank new row removes nothing
+        Harness.X("key Delete", 300, Function() Messages.Count > 0 AndAlso Not System.Windows.Forms.Application.OpenForms.Cast(Of Form).Any(Function(m) m.GetType().Name = "MessageBoxForm" AndAlso m.Visible))
+        Assert.Equal({"現在選択されている行を削除しますか?"}, Messages)   ' no more: the old error made the program try to quit, asking to discard the edit
+        Messages.Clear()
+        Ui(Sub() Assert.Equal(2, g.Rows.Count))
+        Assert.Equal("102", Cell(g, codeCol, 0))
+        Answers.Enqueue(MsgBoxResult.Yes)
         Click(g, CellPoint(g, codeCol, 0))
         X("key Delete")
         Settle(Function() g.Rows.Count = 1)
@@ -291,6 +299,7 @@ Public Class ReportsATest
         X("key ctrl+q", Function() Messages.Count = 1)
         Assert.Contains("画面内は編集されていますが、破棄して終了しますか?", Messages)
         Ui(Sub() Assert.True(f.Visible))
+        Ui(Sub() Assert.True(MyProject.Forms.frmMain.mnuCsv.Enabled))
         Answers.Enqueue(MsgBoxResult.Yes)
         Ui(Sub() CType(f.Controls.Find("Command3", True)(0), Button).PerformClick())
         Settle(Function() Not f.Visible)

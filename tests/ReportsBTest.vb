@@ -239,4 +239,25 @@ Public Class ReportsBTest
         Assert.Equal({"データが300件を超えています"}, Messages)
         Assert.Equal({"横浜油槽所", "101011"}, {Cell(Grid(ReportForm()), 0, 299), Cell(Grid(ReportForm()), 1, 299)})
     End Sub
+
+    ''' <summary>更新 on 80 entries of 351 followed by a 352 finds the repeated office but not the 80-entry limit.</summary>
+    <Fact> Public Sub Check35Allows80EntriesOfAType()
+        Start("w06", {Head31 & "35A"}.Concat(Enumerable.Repeat("351,2025,03,01,101011,1000,,,,,,,1000,,,,,,,1000", 80)).Concat({"352,2025,02,22,101011,1000,,,,,,,1000,,,,,,,1000"}))
+        OpenFromCombo("35")
+        Answers.Enqueue(MsgBoxResult.Yes)
+        Answers.Enqueue(MsgBoxResult.No)
+        Ui(Sub() CObj(ReportForm()).Command1.PerformClick())
+        Dim found As String() = Nothing
+        Ui(Sub() found = MyProject.Forms.frmMain.GRDERR.Rows.Cast(Of DataGridViewRow).Select(Function(x) CStr(x.Cells(4).Value)).ToArray())
+        Assert.Contains("同一の事業所コードが存在します", found)
+        Assert.DoesNotContain("登録できる件数は80件までです", found)
+    End Sub
+
+    ''' <summary>FOpen37 on a file whose header is short tells the failure and leaves no report form open.</summary>
+    <Fact> Public Sub FOpen37OnAShortHeaderFails()
+        Start("d05", {"32,2025,03,01"})
+        OpenFromCombo("37")
+        Assert.Equal({"ファイルの読み込みに失敗しました"}, Messages)
+        Assert.Null(ReportForm())
+    End Sub
 End Class
