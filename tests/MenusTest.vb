@@ -1,6 +1,6 @@
 Imports prjEdit.My
 
-''' <summary>frmMain's menus and the 補助機能 screen (jobs J10-J17), with the file dialogs answered as a user would.</summary>
+''' <summary>frmMain's menus and the 補助機能 screen, with the file dialogs answered as a user would.</summary>
 Public Class MenusTest
     Private Const Header34 As String = "31,2025,03,01,101,山田,需給部,03-0000-0000,2025,03,05,34A"
     Private ReadOnly Rows34 As String() = {"341,2025,03,01,101001,120000", "342,2025,03,01,101001,10000,2000,3000,4000,5000,600,700,25300,800,900"}

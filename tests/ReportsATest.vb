@@ -167,9 +167,7 @@ Public Class ReportsATest
     Private Shared ReadOnly Day1 As New Date(2025, 3, 1)
     Private Shared ReadOnly Day2 As New Date(2025, 3, 8)
 
-    ' ---- the jobs ----
-
-    ''' <summary>J3 新規 → typed row → J7 更新 → file; J4 更新 from the combo → rows and names; J5 ｾﾞﾛ報告 → header-only file listed in the combo.</summary>
+    ''' <summary>新規 → typed row → 更新 → file; 更新 from the combo → rows and names; ｾﾞﾛ報告 → header-only file listed in the combo.</summary>
     <Theory, MemberData(NameOf(AllRows))>
     Public Sub NewFillSaveReopenAndZeroReport(key As String)
         Dim r = Rows(key)
@@ -210,7 +208,7 @@ Public Class ReportsATest
         Assert.Contains("2025/03/08", ComboDates(r))
     End Sub
 
-    ''' <summary>J7 (Ctrl+S, the cursor on the new row) on a report with a wrong code and a wrong quantity: cells coloured, findings in the error list (a click selects the cell), No to saving keeps the file as it was, Yes saves it with no blank row. For 311/312 the findings used to end in 「ヘッダ部が破損」.</summary>
+    ''' <summary>Saving (Ctrl+S, the cursor on the new row) on a report with a wrong code and a wrong quantity: cells coloured, findings in the error list (a click selects the cell), No to saving keeps the file as it was, Yes saves it with no blank row. For 311/312 the findings used to end in 「ヘッダ部が破損」.</summary>
     <Theory, InlineData("301", 1), InlineData("311", 1), InlineData("32", 6), InlineData("33", 6)>
     Public Sub CheckShowsFindingsAndSavesNothingOnNo(key As String, codeCol As Integer)
         Dim r = Rows(key)
@@ -251,7 +249,7 @@ Public Class ReportsATest
         Assert.Equal({Header(r, Day1), bad}, File.ReadAllLines(ReportFile(r, Day1)))   ' saved with no blank row
     End Sub
 
-    ''' <summary>J6: right-click on a code cell → code list, the pick and its name land; right-click on a date cell → calendar, the pick lands; Delete asks, then removes the row.</summary>
+    ''' <summary>Right-click on a code cell → code list, the pick and its name land; right-click on a date cell → calendar, the pick lands; Delete asks, then removes the row.</summary>
     <Theory, InlineData("301"), InlineData("311"), InlineData("32"), InlineData("33")>
     Public Sub RightClickPicksAndDeleteRow(key As String)
         Dim r = Rows(key)
@@ -286,7 +284,7 @@ Public Class ReportsATest
         Ui(Sub() Assert.Equal(1, g.Rows.Count))
     End Sub
 
-    ''' <summary>J9: 閉じる after an edit asks (Ctrl+Q answered No keeps the form, the button answered Yes closes it), the start screen comes back, Init.ini holds the window state, and the next open reads it.</summary>
+    ''' <summary>閉じる after an edit asks (Ctrl+Q answered No keeps the form, the button answered Yes closes it), the start screen comes back, Init.ini holds the window state, and the next open reads it.</summary>
     <Theory, InlineData("301"), InlineData("311"), InlineData("32"), InlineData("33")>
     Public Sub CloseAsksAndKeepsWindowPosition(key As String)
         Dim r = Rows(key)
@@ -332,7 +330,7 @@ Public Class ReportsATest
         Ui(Sub() Assert.True(f.Visible))
     End Sub
 
-    ''' <summary>J7: when the report file cannot be written, the failure is told, 「正常に更新されました」 does not follow and the form stays open.</summary>
+    ''' <summary>When the report file cannot be written, the failure is told, 「正常に更新されました」 does not follow and the form stays open.</summary>
     <Fact>
     Public Sub SaveFailureIsNotReportedAsSuccess()
         Dim r = Rows("301")

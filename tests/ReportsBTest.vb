@@ -108,8 +108,8 @@ Public Class ReportsBTest
             TypeIn(g, CInt(at(0)), If(at.Length > 1, CInt(at(1)), 0), k(1))
         Next
         Assert.StartsWith(name, Cell(g, 0, 0))
-        Dim tot = total.Split("="c), tat = tot(0).Split("@"c)
-        Assert.Equal(tot(1), Cell(g, CInt(tat(0)), If(tat.Length > 1, CInt(tat(1)), 0)))
+        Dim totalParts = total.Split("="c), totalAt = totalParts(0).Split("@"c)
+        Assert.Equal(totalParts(1), Cell(g, CInt(totalAt(0)), If(totalAt.Length > 1, CInt(totalAt(1)), 0)))
 
         ClickCell(g, 0, 0) ' a cell that is not current, so no edit starts
         X("key ctrl+s", 300, Function() Messages.Count > 0 AndAlso Not f.Visible)
@@ -128,7 +128,7 @@ Public Class ReportsBTest
         f = ReportForm()
         Assert.StartsWith(name, Cell(Grid(f), 0, 0))
         Assert.Equal(lines.Split("|"c)(0).Split(","c)(4), Cell(Grid(f), 1, 0))
-        Assert.Equal(tot(1), Cell(Grid(f), CInt(tat(0)), If(tat.Length > 1, CInt(tat(1)), 0)))
+        Assert.Equal(totalParts(1), Cell(Grid(f), CInt(totalAt(0)), If(totalAt.Length > 1, CInt(totalAt(1)), 0)))
 
         Messages.Clear()
         Ui(Sub()
