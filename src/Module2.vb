@@ -769,7 +769,7 @@ ErrTrap:
                     If key <> tmp(0) Then
                         If linecnt > 80 Then
                             ReDim Preserve fErr(cnt)
-                            fErr(cnt) = head & CStr(80) & ",5,0,登録できる件数は80件までです,"
+                            fErr(cnt) = head & "80" & ",5,0,登録できる件数は80件までです,"
                             cnt = cnt + 1
                         End If
                         key = tmp(0)
@@ -879,7 +879,7 @@ ErrTrap:
                 ' The last group never meets a type change, so its count is checked here.
                 If linecnt > 80 Then
                     ReDim Preserve fErr(cnt)
-                    fErr(cnt) = head & CStr(80) & ",5,0,登録できる件数は80件までです,"
+                    fErr(cnt) = head & "80" & ",5,0,登録できる件数は80件までです,"
                     cnt = cnt + 1
                 End If
             Case "36", "361", "362"
@@ -890,7 +890,7 @@ ErrTrap:
                     If key <> tmp(0) Then
                         If linecnt > 80 Then
                             ReDim Preserve fErr(cnt)
-                            fErr(cnt) = head & CStr(80) & ",5,0,登録できる件数は80件までです,"
+                            fErr(cnt) = head & "80" & ",5,0,登録できる件数は80件までです,"
                             cnt = cnt + 1
                         End If
                         key = tmp(0)
@@ -1004,7 +1004,7 @@ ErrTrap:
                 Next
                 If linecnt > 80 Then
                     ReDim Preserve fErr(cnt)
-                    fErr(cnt) = head & CStr(80) & ",5,0,登録できる件数は80件までです,"
+                    fErr(cnt) = head & "80" & ",5,0,登録できる件数は80件までです,"
                     cnt = cnt + 1
                 End If
             Case "37", "371"
@@ -1125,7 +1125,7 @@ ErrTrap:
                 ' that is reported.
                 If UBound(gLine) >= 80 Then
                     ReDim Preserve fErr(cnt)
-                    fErr(cnt) = head & CStr(80) & ",5,0,登録できる件数は80件までです,"
+                    fErr(cnt) = head & "80" & ",5,0,登録できる件数は80件までです,"
                     cnt = cnt + 1
                 End If
         End Select

@@ -319,7 +319,7 @@ Friend Class frmGenyuSyori
                 If sKansanGoukei > 0 Then
                     GRDSYORI1(11, Row).Value = sKansanGoukei
                 Else
-                    GRDSYORI1.Item(11, Row).Value = CStr("")
+                    GRDSYORI1.Item(11, Row).Value = ""
                 End If
             End With
         End If

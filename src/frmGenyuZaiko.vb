@@ -903,11 +903,11 @@ Friend Class frmGenyuZaiko
                                     ' is column 2 (gasoline). Codes 1 to 3 put -1 in the message.
                                     Select Case CInt(typCnvName_In.H_Code)
                                         Case 0
-                                            MsgErrMsg = MsgErrMsg & CStr(0)
+                                            MsgErrMsg = MsgErrMsg & "0"
                                             GRD.Select()
                                             shubetsu_2 = -1
                                         Case 1 To 3
-                                            MsgErrMsg = MsgErrMsg & CStr(-1)
+                                            MsgErrMsg = MsgErrMsg & "-1"
                                             GRD.Select()
                                             shubetsu_2 = -1
                                         Case Is > 3
@@ -1084,10 +1084,10 @@ Friend Class frmGenyuZaiko
 
             Select Case CInt(gCol)
                 Case 0
-                    MsgErrMsg = MsgErrMsg & CStr(-1)
+                    MsgErrMsg = MsgErrMsg & "-1"
                     GRD.Select()
                 Case 1 To 3
-                    MsgErrMsg = MsgErrMsg & CStr(-1)
+                    MsgErrMsg = MsgErrMsg & "-1"
                     GRD.Select()
                 Case Is > 3
                     If (gCol - 5) >= 0 Then

@@ -711,17 +711,17 @@ Friend Class frmJisseki
                         p_strCrtName = p_strCrtName & strOut.V_Name & ","
                         p_strCrtName = p_strCrtName & strOut.H_Name & ","
                         p_strCrtName = p_strCrtName & Field(9) & ","
-                        p_strCrtName = p_strCrtName & CStr(1) & ","
+                        p_strCrtName = p_strCrtName & "1" & ","
                         p_strCrtName = p_strCrtName & CStr(iRow) & ","
 
 						' Item codes 0..3 give no cell (-1). Codes above 3 give code minus 4, so
 						' code 7 gives 3.
 						Select Case strItem.H_Code
 							Case 0
-								p_strCrtName = p_strCrtName & CStr(0)
+								p_strCrtName = p_strCrtName & "0"
 								posCol = -1
 							Case 1 To 3
-								p_strCrtName = p_strCrtName & CStr(-1)
+								p_strCrtName = p_strCrtName & "-1"
                                 posCol = -1
                                 Grd.Select()
                             Case Is > 3
@@ -858,10 +858,10 @@ Friend Class frmJisseki
 
         Select Case gCol
             Case 0
-                p_strCrtName = p_strCrtName & CStr(-1)
+                p_strCrtName = p_strCrtName & "-1"
                 Grd.Select()
             Case 1 To 3
-                p_strCrtName = p_strCrtName & CStr(-1)
+                p_strCrtName = p_strCrtName & "-1"
                 Grd.Select()
             Case Is > 3
                 ' gCol = 4 gives a negative offset, so nothing is added to p_strCrtName.

@@ -719,7 +719,7 @@ Err_Source:
         iBuf = Handle.ToInt32
         sBuf = FncFolderDlg(iBuf)
         sBuf = Replace(sBuf, vbNullChar, "")
-        If sBuf = CStr(2) Then
+        If sBuf = "2" Then
         Else
             txtSTemp.Text = sBuf
 

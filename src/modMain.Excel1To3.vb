@@ -159,7 +159,7 @@ Partial Module modMain
                 If XX1 > XX1_A - 1 Then
                     If Not (XX1_A < intExcelCnt3_1) Then
                         tmpobj.worksheets(X1).Rows(CStr(XX1_A) & ":" & CStr(XX1_A)).Select()
-                        tmpobj.Selection.Insert(Shift:=CInt(-4121))
+                        tmpobj.Selection.Insert(Shift:=-4121)
                         XX1_A = XX1_A + 1
                         ' Each inserted row moves the later sections down by one, so their start
                         ' rows and the section 3 limit advance with XX1_A.
@@ -207,7 +207,7 @@ Partial Module modMain
                 ' when a row is inserted.
                 If XX3 > XX1_B - 1 Then
                     tmpobj.worksheets(X1).Rows(CStr(XX1_B) & ":" & CStr(XX1_B)).Select()
-                    tmpobj.Selection.Insert(Shift:=CInt(-4121))
+                    tmpobj.Selection.Insert(Shift:=-4121)
                     XX1_B = XX1_B + 1
                 End If
 

@@ -7,19 +7,19 @@ Partial Module modMain
         Dim sFLNM As String
         Dim FileNum As Integer
         ReDim m33(7)
-        m33(0) = CStr(0)
-        m33(1) = CStr(1)
-        m33(2) = CStr(2)
-        m33(3) = CStr(4)
-        m33(4) = CStr(6)
-        m33(5) = CStr(7)
-        m33(6) = CStr(9)
+        m33(0) = "0"
+        m33(1) = "1"
+        m33(2) = "2"
+        m33(3) = "4"
+        m33(4) = "6"
+        m33(5) = "7"
+        m33(6) = "9"
         ReDim f33(8)
-        f33(0) = CStr(-1)
+        f33(0) = "-1"
         f33(1) = m33(0)
         f33(2) = m33(1)
         f33(3) = m33(2)
-        f33(4) = CStr(-1)
+        f33(4) = "-1"
         f33(5) = m33(3)
         f33(6) = m33(4)
         f33(7) = m33(5)

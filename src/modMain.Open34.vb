@@ -271,7 +271,7 @@ Partial Module modMain
                             frmS1.GRDSYORI1(2, currow).Value = "払出量"
                             ' FromWin32 reads the integer as a Win32 COLORREF: red in the low
                             ' byte, blue in the third.
-                            frmS1.GRDSYORI1(2, currow).Style.BackColor = System.Drawing.ColorTranslator.FromWin32(CInt(13811126))
+                            frmS1.GRDSYORI1(2, currow).Style.BackColor = System.Drawing.ColorTranslator.FromWin32(13811126)
 
                             ' For 342 to 344, column 1 is locked and columns 0 and 1 get white
                             ' text on the white background set below, so their contents are
@@ -282,12 +282,12 @@ Partial Module modMain
                         Case "341"
                             frmS1.GRDSYORI1(2, currow).Value = "処理量"
                             i = currow
-                            frmS1.GRDSYORI1(2, currow).Style.BackColor = System.Drawing.ColorTranslator.FromWin32(CInt(16777152))
+                            frmS1.GRDSYORI1(2, currow).Style.BackColor = System.Drawing.ColorTranslator.FromWin32(16777152)
 
                         Case "342"
                             frmS1.GRDSYORI1(2, currow).Value = "生産量"
                             frmS1.GRDSYORI1(2, currow).Style.BackColor = System.Drawing.Color.LightGreen
-                            frmS1.GRDSYORI1(2, currow).Style.BackColor = System.Drawing.ColorTranslator.FromWin32(CInt(12648384))
+                            frmS1.GRDSYORI1(2, currow).Style.BackColor = System.Drawing.ColorTranslator.FromWin32(12648384)
 
                             frmS1.GRDSYORI1(1, currow).ReadOnly = True
                             frmS1.GRDSYORI1(0, currow).Style.ForeColor = System.Drawing.Color.White
@@ -295,7 +295,7 @@ Partial Module modMain
                         Case "343"
                             frmS1.GRDSYORI1(2, currow).Value = "受入量"
                             frmS1.GRDSYORI1(2, currow).Style.BackColor = System.Drawing.Color.MediumPurple
-                            frmS1.GRDSYORI1(2, currow).Style.BackColor = System.Drawing.ColorTranslator.FromWin32(CInt(14737632))
+                            frmS1.GRDSYORI1(2, currow).Style.BackColor = System.Drawing.ColorTranslator.FromWin32(14737632)
 
                             frmS1.GRDSYORI1(1, currow).ReadOnly = True
                             frmS1.GRDSYORI1(0, currow).Style.ForeColor = System.Drawing.Color.White
@@ -313,7 +313,7 @@ Partial Module modMain
                     Else
                         frmS1.GRDSYORI1(3, currow).Style.BackColor = GRIDCOLOR
                         frmS1.GRDSYORI1(3, currow).ReadOnly = True
-                        frmS1.GRDSYORI1(11, currow).Style.BackColor = System.Drawing.ColorTranslator.FromWin32(CInt(16443358))
+                        frmS1.GRDSYORI1(11, currow).Style.BackColor = System.Drawing.ColorTranslator.FromWin32(16443358)
                         frmS1.GRDSYORI1(0, currow).Style.BackColor = System.Drawing.Color.White
                         frmS1.GRDSYORI1(1, currow).Style.BackColor = System.Drawing.Color.White
                     End If
