@@ -386,9 +386,7 @@ E_Exit:
 
 ErrorHandler:
 
-        FileClose(r1)
-        frm.Close()
-        MsgBox("ファイルの読み込みに失敗しました", MsgBoxStyle.Critical)
+        CloseFailedOpen(r1, frm)
 
     End Function
 End Module

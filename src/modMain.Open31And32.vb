@@ -230,9 +230,7 @@ Partial Module modMain
 
 ErrorHandler:
 
-        FileClose(fno)
-        objFrm.Close()
-        MsgBox("ファイルの読み込みに失敗しました", MsgBoxStyle.Critical)
+        CloseFailedOpen(fno, objFrm)
 
     End Function
 
@@ -419,9 +417,7 @@ ErrorHandler:
 
 ErrorHandler:
 
-        FileClose(fno)
-        objFrm.Close()
-        MsgBox("ファイルの読み込みに失敗しました", MsgBoxStyle.Critical)
+        CloseFailedOpen(fno, objFrm)
 
     End Function
 

@@ -190,9 +190,7 @@ Partial Module modMain
 
 ErrorHandler:
 
-        FileClose(FileNum)
-        o.Close()
-        MsgBox("ファイルの読み込みに失敗しました", MsgBoxStyle.Critical)
+        CloseFailedOpen(FileNum, o)
 
     End Function
 

@@ -359,9 +359,7 @@ SelectGrid:
 
 ErrorHandler:
 
-        FileClose(i_file)
-        frmS1.Close()
-        MsgBox("ファイルの読み込みに失敗しました", MsgBoxStyle.Critical)
+        CloseFailedOpen(i_file, frmS1)
 
     End Function
 #End Region

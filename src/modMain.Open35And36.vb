@@ -246,9 +246,7 @@ ExitPath:
 
 ErrorHandler:
 
-        FileClose(fp)
-        frmHead.Close()
-        MsgBox("ファイルの読み込みに失敗しました", MsgBoxStyle.Critical)
+        CloseFailedOpen(fp, frmHead)
 
     End Function
 
@@ -378,9 +376,7 @@ ExitPath:
 
 ErrorHandler:
 
-        FileClose(fp)
-        frmHead.Close()
-        MsgBox("ファイルの読み込みに失敗しました", MsgBoxStyle.Critical)
+        CloseFailedOpen(fp, frmHead)
 
     End Function
 

@@ -231,11 +231,16 @@ Partial Module modMain
 
 ErrorHandler:
 
-        FileClose(fno)
-        frmX.Close()
-        MsgBox("ファイルの読み込みに失敗しました", MsgBoxStyle.Critical)
+        CloseFailedOpen(fno, frmX)
 
     End Function
+
+    ''' <summary>Ends a loader whose read failed: closes its file and its half-filled form and says so.</summary>
+    Private Sub CloseFailedOpen(ByVal fno As Integer, ByVal frm As Form)
+        FileClose(fno)
+        frm.Close()
+        MsgBox("ファイルの読み込みに失敗しました", MsgBoxStyle.Critical)
+    End Sub
 
     '変数名：InsertDB
     '   機能：
