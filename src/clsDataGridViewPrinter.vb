@@ -471,6 +471,7 @@ Public Class clsDataGridViewPrinter
 
                         Y += cell.Height
                         m_intIndx += 1
+                        firstflg = False
                     Else
                         ' m_intIndx switches from head rows to data rows here.
                         m_intIndx = 0
@@ -482,6 +483,7 @@ Public Class clsDataGridViewPrinter
                     End If
                 Loop
                 headerflg = False
+                firstflg = True
             End If
 
 
@@ -551,8 +553,9 @@ Public Class clsDataGridViewPrinter
                         nextPageFlag = False
                     End If
 
-                    ' The row that does not fit starts the next image. m_intIndx stays on it.
-                    If Y + currentrowhight > sngY Then
+                    ' The row that does not fit starts the next image. m_intIndx stays on it. The
+                    ' first row of a later image is drawn even so, as no image has more room.
+                    If Y + currentrowhight > sngY AndAlso Not (firstflg AndAlso m_intNowPage > 1) Then
                         hasMorePages = True
                         Exit Do
                     End If
@@ -679,7 +682,7 @@ Public Class clsDataGridViewPrinter
     Private Sub m_objPrinterDoc_EndPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs)
         ' When the preview's own print button sends output to the printer, the preview dialog
         ' is hidden once printing ends.
-        If e.PrintAction = PrintAction.PrintToPrinter Then
+        If e.PrintAction = PrintAction.PrintToPrinter AndAlso Me.m_objPrintPreview IsNot Nothing Then
             Me.m_objPrintPreview.Hide()
         End If
     End Sub
@@ -861,6 +864,7 @@ Public Class clsDataGridViewPrinter
                     Next
                     Y += cell.Height
                     m_intIndx += 1
+                    firstflg = False
                 Else
                     ' Once every head row is drawn, m_intIndx is reset to 0 so that it indexes
                     ' the data grid's rows from here on.
@@ -874,6 +878,7 @@ Public Class clsDataGridViewPrinter
             Loop
             ' The head block is skipped on later pages until the last row resets headFlag.
             headFlag = False
+            firstflg = True
         End If
 
         '''================================================================================
@@ -947,8 +952,9 @@ Public Class clsDataGridViewPrinter
                 End If
 
                 ' A row that does not fit is left for the next page. m_intIndx is not
-                ' advanced, so the next PrintPage call starts with this same row.
-                If Y + currentrowheight > sngY Then
+                ' advanced, so the next PrintPage call starts with this same row. The first row
+                ' of a later page is printed even so, as no page has more room.
+                If Y + currentrowheight > sngY AndAlso Not (firstflg AndAlso m_intNowPage > 1) Then
                     e.HasMorePages = True
                     Exit Do
                 End If
