@@ -476,8 +476,9 @@ Friend Class frmYunyuJisseki
 
                             ' H_Code 0 reports column 0. Codes 1 to 3 go through f32 unchanged.
                             ' Code 4 reports -1. Codes above 4 are reduced by one first, so 5 goes
-                            ' through f32 as 4. For 0 and 4, intKigoCD keeps its value from an
-                            ' earlier line, or 0 on the first line.
+                            ' through f32 as 4. For 0 and 4, intKigoCD is -1 and no cell is
+                            ' coloured.
+                            intKigoCD = -1
                             If tmpCnv.H_Code = 0 Then
                                 strMsg = strMsg & 0
                             Else
@@ -498,18 +499,18 @@ Friend Class frmYunyuJisseki
                             If gCommand = True Then
                                 If gRow = tmpCnv.V_Code And gCol = tmpCnv.H_Code Then
                                     If strWk(8) = "0" Then
-                                        tmpGRD(intKigoCD, tmpRow).Style.BackColor = ERRBKCOLOR
+                                        If intKigoCD >= 0 Then tmpGRD(intKigoCD, tmpRow).Style.BackColor = ERRBKCOLOR
                                         ErrFlg = True
                                     Else
-                                        If tmpGRD(intKigoCD, tmpRow).Style.BackColor <> ERRBKCOLOR Then tmpGRD(intKigoCD, tmpRow).Style.BackColor = WNGBKCOLOR
+                                        If intKigoCD >= 0 AndAlso tmpGRD(intKigoCD, tmpRow).Style.BackColor <> ERRBKCOLOR Then tmpGRD(intKigoCD, tmpRow).Style.BackColor = WNGBKCOLOR
                                     End If
                                 End If
                             Else
                                 If (strWk(8)) = "0" Then
-                                    tmpGRD(intKigoCD, tmpRow).Style.BackColor = ERRBKCOLOR
+                                    If intKigoCD >= 0 Then tmpGRD(intKigoCD, tmpRow).Style.BackColor = ERRBKCOLOR
                                     ErrFlg = True
                                 Else
-                                    If tmpGRD(intKigoCD, tmpRow).Style.BackColor <> ERRBKCOLOR Then tmpGRD(intKigoCD, tmpRow).Style.BackColor = WNGBKCOLOR
+                                    If intKigoCD >= 0 AndAlso tmpGRD(intKigoCD, tmpRow).Style.BackColor <> ERRBKCOLOR Then tmpGRD(intKigoCD, tmpRow).Style.BackColor = WNGBKCOLOR
                                 End If
                             End If
                             tmpGRD = Nothing

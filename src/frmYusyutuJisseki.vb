@@ -440,7 +440,9 @@ Next ctl
                             errFormName = errFormName & MYu & "," ' 7:行番号
                             ' The horizontal code becomes a grid column for field 8. 0 stays 0, 4
                             ' becomes -1, the bonded grid's code 7 becomes the column after
-                            ' m33(3), and the rest go through f33.
+                            ' m33(3), and the rest go through f33. For 0 and 4, Col is -1 and no
+                            ' cell is coloured.
+                            Col = -1
                             If cnvIN.H_Code = 0 Then
                                 errFormName = errFormName & 0
                             ElseIf cnvIN.H_Code >= 1 And cnvIN.H_Code <= 3 Then
@@ -465,23 +467,23 @@ Next ctl
                             If gCommand Then
                                 If (gRow = cnvIN.V_Code) And (gCol = cnvIN.H_Code) Then
                                     If tmpline(8) = "0" Then                        ' Upd 2018/03/21
-                                        grd.Item(Col, MYu).Style.BackColor = ERRBKCOLOR ' エラー                ' Add 2018/03/21
+                                        If Col >= 0 Then grd.Item(Col, MYu).Style.BackColor = ERRBKCOLOR ' エラー                ' Add 2018/03/21
                                         errBaifu = True
                                     Else
                                         ' An error color is never replaced by a warning color, so
                                         ' a cell with both an error and a warning stays marked as
                                         ' an error.
-                                        If grd.Item(Col, MYu).Style.BackColor <> ERRBKCOLOR Then grd.Item(Col, MYu).Style.BackColor = WNGBKCOLOR ' 警告
+                                        If Col >= 0 AndAlso grd.Item(Col, MYu).Style.BackColor <> ERRBKCOLOR Then grd.Item(Col, MYu).Style.BackColor = WNGBKCOLOR ' 警告
                                     End If
                                 End If
                             Else
                                 ' Any line with field 8 equal to "0" sets errBaifu. That choice
                                 ' decides between the error prompt and the warning prompt below.
                                 If tmpline(8) = "0" Then                            ' Upd 2018/03/21
-                                    grd.Item(Col, MYu).Style.BackColor = ERRBKCOLOR ' エラー                    ' Add 2018/03/21
+                                    If Col >= 0 Then grd.Item(Col, MYu).Style.BackColor = ERRBKCOLOR ' エラー                    ' Add 2018/03/21
                                     errBaifu = True
                                 Else
-                                    If grd.Item(Col, MYu).Style.BackColor <> ERRBKCOLOR Then grd.Item(Col, MYu).Style.BackColor = WNGBKCOLOR ' 警告     ' Add 2018/03/21
+                                    If Col >= 0 AndAlso grd.Item(Col, MYu).Style.BackColor <> ERRBKCOLOR Then grd.Item(Col, MYu).Style.BackColor = WNGBKCOLOR ' 警告     ' Add 2018/03/21
                                 End If
                             End If
                             grd.Refresh()

@@ -737,11 +737,12 @@ Friend Class frmZaikoJisseki
                         strName = strName & TabID & ","
                         strName = strName & lngCount & ","
                         ' H_Code maps to a grid column as follows: 0 stays 0, 1 to 3 become -1 (no
-                        ' cell), and 4 or more become H_Code - 4.
+                        ' cell), and 4 or more become H_Code - 4. Only 4 or more colour a cell.
                         Select Case varData.H_Code
                             Case 0
                                 strName = strName & 0
                                 Target.Select()
+                                i = -1
                             Case 1, 2, 3
                                 strName = strName & -1
                                 Target.Select()
@@ -759,22 +760,22 @@ Friend Class frmZaikoJisseki
                                 ' the warning colour, but never over a cell already in the error
                                 ' colour, so an error outranks a warning whatever the line order.
                                 If CsvLine(8) = "0" Then
-                                    Target.Item(i, lngCount).Style.BackColor = ERRBKCOLOR
+                                    If i >= 0 Then Target.Item(i, lngCount).Style.BackColor = ERRBKCOLOR
                                     ' blnErrorFound is set only by errors, not warnings, and it
                                     ' chooses which save prompt follows.
                                     blnErrorFound = True
                                 Else
-                                    If Target.Item(i, lngCount).Style.BackColor <> ERRBKCOLOR Then
+                                    If i >= 0 AndAlso Target.Item(i, lngCount).Style.BackColor <> ERRBKCOLOR Then
                                         Target.Item(i, lngCount).Style.BackColor = WNGBKCOLOR
                                     End If
                                 End If
                             End If
                         Else
                             If CsvLine(8) = "0" Then
-                                Target.Item(i, lngCount).Style.BackColor = ERRBKCOLOR
+                                If i >= 0 Then Target.Item(i, lngCount).Style.BackColor = ERRBKCOLOR
                                 blnErrorFound = True
                             Else
-                                If Target.Item(i, lngCount).Style.BackColor <> ERRBKCOLOR Then
+                                If i >= 0 AndAlso Target.Item(i, lngCount).Style.BackColor <> ERRBKCOLOR Then
                                     Target.Item(i, lngCount).Style.BackColor = WNGBKCOLOR
                                 End If
                             End If
