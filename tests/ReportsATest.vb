@@ -1,5 +1,4 @@
 Imports System.Drawing
-Imports System.Reflection
 Imports prjEdit.My
 
 ''' <summary>
@@ -79,7 +78,7 @@ Public Class ReportsATest
 
     Private Shared Pending As Integer
 
-    ''' <summary>Acts on a modal dialog of the program (code list, calendar) as soon as it is shown.</summary>
+    ''' <summary>Acts on a modal dialog of the program (code list, calendar) as soon as it is shown: the act clicks in it as a person does (Mono ignores a Close raised in code while the main window is still the active form).</summary>
     Private Shared Sub WhenShown(Of T As Form)(act As Action(Of T))
         Threading.Interlocked.Increment(Pending)
         Ui(Sub()
@@ -257,14 +256,22 @@ Public Class ReportsATest
         ClickRow(r, "cmdNew", Day1)
         Dim g = Grid(Report())
         Dim codeCol = If(r.NameCol = 0, 1, 6), dateCol = r.Cols(1)
-        WhenShown(Of prjEdit.frmMaster)(Sub(m) m.List1.SelectedIndex = 1)
+        WhenShown(Of prjEdit.frmMaster)(Sub(m)
+                                             Dim rc = m.List1.GetItemRectangle(1)
+                                             Dim item = m.List1.PointToScreen(New Point(rc.X + 20, rc.Y + rc.Height \ 2))
+                                             Diagnostics.Process.Start("xdotool", "mousemove " & item.X & " " & item.Y & " click 1")   ' the person clicks the second code
+                                         End Sub)
         Click(g, CellPoint(g, codeCol, 0), 3)
         Settle(Function() g(codeCol, 0).Value IsNot Nothing)
         Assert.Equal("102", Cell(g, codeCol, 0))
         Assert.Equal("アラビアンミディアム", Cell(g, r.NameCol, 0))
         WhenShown(Of prjEdit.frmCalender)(Sub(c)
                                               c.MV.SetDate(New Date(2025, 3, 15))
-                                              GetType(MonthCalendar).GetMethod("OnDateSelected", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c.MV, {New DateRangeEventArgs(c.MV.SelectionStart, c.MV.SelectionEnd)})
+                                              Dim pts = From y In Enumerable.Range(0, c.MV.Height \ 2) From x In Enumerable.Range(0, c.MV.Width \ 2)
+                                                        Let h = c.MV.HitTest(x * 2, y * 2)
+                                                        Where h.HitArea = MonthCalendar.HitArea.Date AndAlso h.Time.Date = New Date(2025, 3, 15) Select c.MV.PointToScreen(New Point(x * 2, y * 2))
+                                              Dim day = pts.ElementAt(pts.Count() \ 2)
+                                              Diagnostics.Process.Start("xdotool", "mousemove " & day.X & " " & day.Y & " click 1")   ' the person clicks the 15th
                                           End Sub)
         Click(g, CellPoint(g, dateCol + 1, 0), 3)
         Settle(Function() g(dateCol, 0).Value IsNot Nothing)
