@@ -267,10 +267,10 @@ Public Class ReportsATest
         Assert.Equal("アラビアンミディアム", Cell(g, r.NameCol, 0))
         WhenShown(Of prjEdit.frmCalender)(Sub(c)
                                               c.MV.SetDate(New Date(2025, 3, 15))
-                                              Dim pts = From y In Enumerable.Range(0, c.MV.Height \ 2) From x In Enumerable.Range(0, c.MV.Width \ 2)
+                                              Dim pts = (From y In Enumerable.Range(0, c.MV.Height \ 2) From x In Enumerable.Range(0, c.MV.Width \ 2)
                                                         Let h = c.MV.HitTest(x * 2, y * 2)
-                                                        Where h.HitArea = MonthCalendar.HitArea.Date AndAlso h.Time.Date = New Date(2025, 3, 15) Select c.MV.PointToScreen(New Point(x * 2, y * 2))
-                                              Dim day = pts.ElementAt(pts.Count() \ 2)
+                                                        Where h.HitArea = MonthCalendar.HitArea.Date AndAlso h.Time.Date = New Date(2025, 3, 15) Select c.MV.PointToScreen(New Point(x * 2, y * 2))).ToList()
+                                              Dim day = pts(pts.Count \ 2)
                                               Diagnostics.Process.Start("xdotool", "mousemove " & day.X & " " & day.Y & " click 1")   ' the person clicks the 15th
                                           End Sub)
         Click(g, CellPoint(g, dateCol + 1, 0), 3)
